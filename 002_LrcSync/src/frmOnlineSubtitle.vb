@@ -1,0 +1,30 @@
+Imports System.Windows.Forms
+Imports System.Diagnostics
+
+Public Class frmOnlineSubtitle
+
+    Private Sub lnkNikse_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkNikse.LinkClicked
+        Try
+            Dim url As String = "https://www.nikse.dk"
+            ' A LinkData value set on the clicked link overrides this default address.
+            If e.Link.LinkData IsNot Nothing Then
+                url = e.Link.LinkData.ToString()
+            End If
+
+            ' Without shell execute, Start treats the URL as a program path and fails.
+            Dim psi As New ProcessStartInfo With {
+                .FileName = url,
+                .UseShellExecute = True
+            }
+            Process.Start(psi)
+        Catch ex As Exception
+            MessageBox.Show("Unable to open link.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    Private Sub frmOnlineSubtitle_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        Dim scale As Single = GetDpiScaleFactor(Me)
+        ScaleClientSize(Me, scale)
+    End Sub
+
+End Class

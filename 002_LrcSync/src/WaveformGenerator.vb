@@ -20,7 +20,7 @@ Public Class WaveformGenerator
     ''' With 200 peaks per second this gives 8000 \ 200 = 40 samples per peak.
     ''' </summary>
     Private Const SAMPLE_RATE As Integer = 8000
-    Private Const CACHE_FOLDER As String = "C:\ProgramData\LrcSync\Cache"
+    Private Shared ReadOnly CACHE_FOLDER As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData), "LrcSync", "Cache")
 
     ' ════════════════════════════════════════════════════════════════════════
     '  State
@@ -227,7 +227,12 @@ Public Class WaveformGenerator
         Dim shortPath As New Text.StringBuilder(1024)
         ' The call returns 0 on failure, or the required buffer size if the buffer is too small,
         ' so only a result under the capacity is a complete short path.
-        Dim result = GetShortPathName(path, shortPath, shortPath.Capacity)
+        Dim result As Integer = 0
+        Try
+            result = GetShortPathName(path, shortPath, shortPath.Capacity)
+        Catch ex As Exception
+            ' No kernel32 here (e.g. under Mono): the path is used as it is.
+        End Try
 
         If result > 0 AndAlso result < shortPath.Capacity Then
             Return shortPath.ToString()

@@ -281,6 +281,18 @@ Partial Public Class frmMain
         iMediaCurrentMs = 0
     End Sub
 
+    ' Playback has ended by itself: the play state is reset as DoMediaStop does, without the player.
+    Private Sub DoPlayerEnded()
+        UnsetPauseTrigger()
+        btMediaPlay.Appearance.Image = btPlayHot.Appearance.Image
+        btMediaPause.Appearance.Image = btPauseHot.Appearance.Image
+        btMediaRestart.Enabled = False
+        btMediaBack.Enabled = False
+        btMediaNext.Enabled = False
+        tmrLyrics.Enabled = False
+        bIsMediaPlaying = False
+    End Sub
+
     'DISPOSE OF AUDIO FILE METADATA (IF ANY)
     Private Sub DisposeMetadata()
         If myMetadata Is Nothing Then Exit Sub
@@ -333,7 +345,7 @@ Partial Public Class frmMain
     End Sub
 
     'WAVEFORM GENERATION EVENT HANDLERS
-    Private Sub WaveformGenerator_Complete(sender As Object, peaks As Single(), durationSeconds As Double, wasCached As Boolean, mediaFilePath As String)
+    Private Sub WaveformGenerator_Complete(sender As Object, peaks As Single(), durationSeconds As Double, wasCached As Boolean, mediaFilePath As String) Handles _waveformGenerator.GenerationComplete
         ' Only process if this is for the currently selected media file
         If Not String.Equals(mediaFilePath, _waveformMediaPath, StringComparison.OrdinalIgnoreCase) Then Return
 
@@ -360,7 +372,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub WaveformGenerator_Failed(sender As Object, errorMessage As String)
+    Private Sub WaveformGenerator_Failed(sender As Object, errorMessage As String) Handles _waveformGenerator.GenerationFailed
         If Me.InvokeRequired Then
             Me.BeginInvoke(New Action(Sub()
                                           ' Clearing the path means the next DoMediaPrepare on the
@@ -379,7 +391,7 @@ Partial Public Class frmMain
     End Sub
 
     'WAVEFORM USER INTERACTION EVENT HANDLERS
-    Private Sub WaveformRenderer_SeekRequested(sender As Object, positionMs As Double)
+    Private Sub WaveformRenderer_SeekRequested(sender As Object, positionMs As Double) Handles _waveformRenderer.SeekRequested
         If bIsMediaPlaying Then myPlayer.Position.FromBegin = TimeSpan.FromMilliseconds(positionMs)
     End Sub
 
@@ -387,7 +399,7 @@ Partial Public Class frmMain
     ''' entryIndex is the 1-based value in the "Index" column, not a grid row position. The catalog
     ''' and the word-timing keys use entryIndex - 1.
     ''' </summary>
-    Private Sub WaveformRenderer_LyricTimeChanged(sender As Object, entryIndex As Integer, newStartMs As Double, newEndMs As Double)
+    Private Sub WaveformRenderer_LyricTimeChanged(sender As Object, entryIndex As Integer, newStartMs As Double, newEndMs As Double) Handles _waveformRenderer.LyricTimeChanged
         ' Find the grid row with matching Index
         For _RowIndex As Integer = 0 To iGridLyrics.Rows.Count - 1
             Dim _Row = iGridLyrics.Rows(_RowIndex)
@@ -626,7 +638,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub chkAutoPreview_Click(sender As Object, e As EventArgs) Handles chkAutoPreview.Click
-        Exit Sub
+        bAutoPreview = chkAutoPreview.Checked
     End Sub
 
     Private Sub btMediaPlay_Click(sender As Object, e As EventArgs) Handles btMediaPlay.Click

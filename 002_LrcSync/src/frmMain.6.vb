@@ -7,10 +7,6 @@ Partial Public Class frmMain
 
     ' Enhanced format properties
 
-    Private Property iGridWords As TenTec.Windows.iGridLib.iGrid
-    Private Property cmWords As ContextMenuStrip
-    Private Property mnuWordAdd As ToolStripMenuItem
-    Private Property mnuWordDelete As ToolStripMenuItem
 
     ' Runs write with all line and word times shifted by the display offset,
     ' then puts the original times back.
@@ -261,7 +257,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub iGridWords_CellMouseDown(sender As Object, e As TenTec.Windows.iGridLib.iGCellMouseDownEventArgs)
+    Private Sub iGridWords_CellMouseDown(sender As Object, e As TenTec.Windows.iGridLib.iGCellMouseDownEventArgs) Handles iGridWords.CellMouseDown
         If e.Button = Windows.Forms.MouseButtons.Right Then
             ' Make the right-clicked cell the current cell so that the context menu handlers can operate on that cell
             iGridWords.SetCurCell(e.RowIndex, e.ColIndex)
@@ -272,7 +268,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    Private Sub iGridWords_AfterCommitEdit(sender As Object, e As TenTec.Windows.iGridLib.iGAfterCommitEditEventArgs)
+    Private Sub iGridWords_AfterCommitEdit(sender As Object, e As TenTec.Windows.iGridLib.iGAfterCommitEditEventArgs) Handles iGridWords.AfterCommitEdit
         Dim r As TenTec.Windows.iGridLib.iGRow = iGridWords.Rows(e.RowIndex)
         Dim sKey As String = iGridWords.Cols(e.ColIndex).Key
 
@@ -483,7 +479,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub mnuWordAdd_Click(sender As Object, e As EventArgs)
+    Private Sub mnuWordAdd_Click(sender As Object, e As EventArgs) Handles mnuWordAdd.Click
         If iGridWords.CurRow IsNot Nothing AndAlso _IsEnhancedMode Then
             Dim r As TenTec.Windows.iGridLib.iGRow = iGridWords.CurRow
             Dim parts() As String = r.Cells("WordIndex").Value.ToString().Split("-"c)
@@ -526,7 +522,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Sub mnuWordDelete_Click(sender As Object, e As EventArgs)
+    Private Sub mnuWordDelete_Click(sender As Object, e As EventArgs) Handles mnuWordDelete.Click
         If iGridWords.CurRow IsNot Nothing AndAlso _IsEnhancedMode Then
             Dim r As TenTec.Windows.iGridLib.iGRow = iGridWords.CurRow
             Dim parts() As String = r.Cells("WordIndex").Value.ToString().Split("-"c)

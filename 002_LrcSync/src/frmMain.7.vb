@@ -412,7 +412,7 @@ Partial Public Class frmMain
         End Using
     End Sub
 
-    Private Sub ctxRaw_Opening(sender As Object, e As CancelEventArgs)
+    Private Sub ctxRaw_Opening(sender As Object, e As CancelEventArgs) Handles ctxRaw.Opening
         ' Both paste items are enabled only while the clipboard holds text.
         Dim hasText As Boolean = Clipboard.ContainsText()
         mnuRawPaste.Enabled = hasText
@@ -422,16 +422,16 @@ Partial Public Class frmMain
     ''' <summary>
     ''' Paste may bring in rich formatting from the clipboard.
     ''' </summary>
-    Private Sub mnuRawPaste_Click(sender As Object, e As EventArgs)
+    Private Sub mnuRawPaste_Click(sender As Object, e As EventArgs) Handles mnuRawPaste.Click
         If Clipboard.ContainsText() Then txtRaw.Paste()
     End Sub
 
-    Private Sub mnuRawPastePlain_Click(sender As Object, e As EventArgs)
+    Private Sub mnuRawPastePlain_Click(sender As Object, e As EventArgs) Handles mnuRawPastePlain.Click
         ' Inserts the clipboard text without formatting, replacing the current selection.
         If Clipboard.ContainsText() Then txtRaw.SelectedText = Clipboard.GetText()
     End Sub
 
-    Private Sub mnuRawClear_Click(sender As Object, e As EventArgs)
+    Private Sub mnuRawClear_Click(sender As Object, e As EventArgs) Handles mnuRawClear.Click
         txtRaw.Clear()
     End Sub
 

@@ -26,7 +26,7 @@ Public Class frmMetaProperties
             ' inserting or reordering labels shifts every property onto a different tag. The
             ' constructor always adds all twelve rows, which is why the getters index without a
             ' count check.
-            For Each str In New String() {"Title (ti)", "Artist (ar)", "Album (al)", "Author (au)", "Length (length)", "Lrc author (by)", "Offset (offset)", "Comment (#)", "Editor (re)", "Version (ve)", "File Created", "File Last Modified"}
+            For Each str As String In New String() {"Title (ti)", "Artist (ar)", "Album (al)", "Author (au)", "Length (length)", "Lrc author (by)", "Offset (offset)", "Comment (#)", "Editor (re)", "Version (ve)", "File Created", "File Last Modified"}
                 Dim iGRow As iGRow = .Rows.Add()
                 iGRow.Cells("Property").Value = str
                 iGRow.Cells("Value").Value = ""

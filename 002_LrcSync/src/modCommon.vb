@@ -595,7 +595,9 @@ Module modCommon
     Public Function GetDpiScaleFactor(f As Form) As Single
         Try
             ' 144 DPI gives 1.5. A failed DPI read means no scaling.
-            Return CSng(f.DeviceDpi) / 96.0F
+            Using g As Graphics = f.CreateGraphics()
+                Return g.DpiX / 96.0F
+            End Using
         Catch ex As Exception
             Return 1.0F
         End Try

@@ -608,6 +608,8 @@ Namespace TenTec.Windows.iGridLib
         Private _selPending As Boolean
         Private _lastCurRow As DataGridViewRow
         Private _editOld As Object
+        Private _inMouse As Boolean
+        Private _dblClickEdit As Boolean
         Private _sortCol As Integer = -1
         Private _sortDesc As Boolean
 
@@ -908,20 +910,36 @@ Namespace TenTec.Windows.iGridLib
                 _selPending = True
             Else
                 MyBase.OnSelectionChanged(e)
-                CheckCurRow()
             End If
         End Sub
 
+        ' A click or key moves the current cell before it updates the selection, so CurRowChanged
+        ' waits until that input has been handled.
         Protected Overrides Sub OnCurrentCellChanged(e As EventArgs)
             MyBase.OnCurrentCellChanged(e)
-            If _quiet = 0 Then CheckCurRow()
+            If _quiet > 0 Then Return
+            If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf CheckCurRow)) Else CheckCurRow()
+        End Sub
+
+        ' A mouse click only selects; a double-click, typing or F2 starts an edit.
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            _inMouse = True
+            If CanFocus AndAlso Not ContainsFocus Then Focus()
+            MyBase.OnMouseDown(e)
+        End Sub
+
+        Protected Overrides Sub OnMouseUp(e As MouseEventArgs)
+            MyBase.OnMouseUp(e)
+            _inMouse = False
         End Sub
 
         Protected Overrides Sub OnCellBeginEdit(e As DataGridViewCellCancelEventArgs)
             Dim cell As iGCell = CellOf(MyBase.Rows(e.RowIndex).Cells(e.ColumnIndex))
             Dim ro As iGBool = cell.ReadOnly
             If ro = iGBool.NotSet Then ro = ColOf(Columns(e.ColumnIndex)).CellStyle.ReadOnly
-            If ro = iGBool.True Then
+            If _inMouse AndAlso Not _dblClickEdit Then
+                e.Cancel = True
+            ElseIf ro = iGBool.True Then
                 e.Cancel = True
             Else
                 Dim args As New iGRequestEditEventArgs(e.RowIndex, e.ColumnIndex)
@@ -962,8 +980,16 @@ Namespace TenTec.Windows.iGridLib
             Dim cell As iGCell = TryCast(MyBase.Rows(e.RowIndex).Cells(e.ColumnIndex).Tag, iGCell)
             If cell IsNot Nothing AndAlso (cell.TypeFlags And iGCellTypeFlags.DoubleClickExecuteEllipsisButtonClick) <> 0 Then
                 RaiseEllipsis(e.RowIndex, e.ColumnIndex)
-            Else
-                RaiseEvent CellDoubleClick(Me, New iGCellDoubleClickEventArgs(e.RowIndex, e.ColumnIndex))
+                Return
+            End If
+            RaiseEvent CellDoubleClick(Me, New iGCellDoubleClickEventArgs(e.RowIndex, e.ColumnIndex))
+            If CurrentCell IsNot Nothing AndAlso CurrentCell.RowIndex = e.RowIndex AndAlso CurrentCell.ColumnIndex = e.ColumnIndex AndAlso Not IsCurrentCellInEditMode Then
+                _dblClickEdit = True
+                Try
+                    BeginEdit(True)
+                Finally
+                    _dblClickEdit = False
+                End Try
             End If
         End Sub
 
@@ -996,7 +1022,16 @@ Namespace TenTec.Windows.iGridLib
             If _sortCol >= 0 AndAlso _sortCol < Columns.Count Then Columns(_sortCol).HeaderCell.SortGlyphDirection = System.Windows.Forms.SortOrder.None
             _sortCol = colIndex
             EndEdit()
+            Dim cur As DataGridViewCell = CurrentCell
             Sort(New RowComparer(colIndex, _sortDesc))
+            If cur IsNot Nothing AndAlso CurrentCell Is Nothing Then
+                _quiet += 1
+                Try
+                    CurrentCell = cur
+                Finally
+                    _quiet -= 1
+                End Try
+            End If
             Columns(colIndex).HeaderCell.SortGlyphDirection = If(_sortDesc, System.Windows.Forms.SortOrder.Descending, System.Windows.Forms.SortOrder.Ascending)
         End Sub
 

@@ -1,0 +1,31 @@
+Imports LrcSync
+
+Public Class MainWindowTests
+
+    <Fact>
+    Public Sub StartUp_PreparesGridsSpeedAndPlugins()
+        Dim f As frmMain = NewMain()
+        Try
+            Assert.Equal("100%", f.cbMediaSpeed.SelectedItem)
+            Assert.Equal(1D, Peek(f, "dMediaPlaybackSpeed"))
+            Assert.True(f.iGridLyrics.Cols.KeyExists("text"))
+            Assert.Contains(f.ToolStripMenuItem1.DropDownItems.Cast(Of ToolStripItem)(), Function(i) i.Text = "Search LrcLib.Net")
+        Finally
+            f.Close()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub HelpAbout_ShowsAboutDialog()
+        Dim f As frmMain = NewMain()
+        Dim shown As String = Nothing
+        WhenShown(Of frmAbout)(Sub(d)
+                                   shown = d.Text
+                                   d.Close()
+                               End Sub)
+        f.mnuHelpAbout.PerformClick()
+        f.Close()
+        Assert.NotNull(shown)
+    End Sub
+
+End Class

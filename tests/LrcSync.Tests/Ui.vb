@@ -1,0 +1,75 @@
+Imports System.Reflection
+Imports LrcSync
+
+''' <summary>
+''' Drives the program's own forms from tests: frmMain shown as the program shows it, its private
+''' handlers and fields reached by name, and modal dialogs answered once they are shown.
+''' </summary>
+Friend Module Ui
+
+    Private Const Any As BindingFlags = BindingFlags.Instance Or BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic
+
+    ''' <summary>A new main window, shown so that its Load start-up runs.</summary>
+    Function NewMain() As frmMain
+        Dim f As New frmMain()
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    ''' <summary>Calls a (private) method of the form by name, e.g. a menu handler.</summary>
+    Function Run(target As Object, name As String, ParamArray args() As Object) As Object
+        Dim m As MethodInfo = target.GetType().GetMethods(Any).First(Function(x) x.Name = name AndAlso x.GetParameters().Length = args.Length)
+        Try
+            Return m.Invoke(target, args)
+        Catch ex As TargetInvocationException
+            Throw ex.InnerException
+        End Try
+    End Function
+
+    ''' <summary>Reads a (private) field or property of the form by name.</summary>
+    Function Peek(target As Object, name As String) As Object
+        Dim fi As FieldInfo = target.GetType().GetField(name, Any)
+        If fi IsNot Nothing Then Return fi.GetValue(target)
+        Return target.GetType().GetProperty(name, Any).GetValue(target, Nothing)
+    End Function
+
+    Sub Poke(target As Object, name As String, value As Object)
+        target.GetType().GetField(name, Any).SetValue(target, value)
+    End Sub
+
+    ''' <summary>
+    ''' Answers the next shown form of type T (a modal dialog opened by the code under test) with
+    ''' the given action, which sets its fields and closes it.
+    ''' </summary>
+    Sub WhenShown(Of T As Form)(answer As Action(Of T))
+        Dim poll As New Timer With {.Interval = 50}
+        AddHandler poll.Tick,
+            Sub()
+                For Each f As Form In Application.OpenForms
+                    If TypeOf f Is T AndAlso f.Visible Then
+                        poll.Stop()
+                        poll.Dispose()
+                        answer(DirectCast(f, T))
+                        Exit For
+                    End If
+                Next
+            End Sub
+        poll.Start()
+    End Sub
+
+    ''' <summary>Answers the next message box with the given button's result.</summary>
+    Sub AnswerMessageBox(result As DialogResult)
+        WhenShown(Of Form)(Sub(f)
+                               If f.GetType().Name <> "MessageBoxForm" Then Return
+                               f.DialogResult = result
+                           End Sub)
+    End Sub
+
+    Function TempFile(ext As String, text As String) As String
+        Dim p As String = Path.Combine(Path.GetTempPath(), "lrcsync-" & Guid.NewGuid().ToString("N") & ext)
+        File.WriteAllText(p, text, System.Text.Encoding.UTF8)
+        Return p
+    End Function
+
+End Module

@@ -16,6 +16,17 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub EveryForm_IsBuiltWithItsResources()
+        Dim forms = GetType(frmMain).Assembly.GetTypes().Where(Function(t) GetType(Form).IsAssignableFrom(t) AndAlso Not t.IsAbstract).ToList()
+        Assert.True(forms.Count >= 15)
+        For Each t As Type In forms
+            Using f As Form = CType(Activator.CreateInstance(t), Form)
+                Assert.NotNull(f.Icon)
+            End Using
+        Next
+    End Sub
+
+    <Fact>
     Public Sub HelpAbout_ShowsAboutDialog()
         Dim f As frmMain = NewMain()
         Dim shown As String = Nothing

@@ -142,7 +142,7 @@ Partial Public Class frmMain
         ' The search order is mp3, m4a, then flac. Only a file with the same base name in the
         ' lyric file's folder is found. With no match, the media target is cleared.
         For Each sExt As String In New String() {".mp3", ".m4a", ".flac"}
-            Dim sSearch As String = sPath & "\" & sFile & sExt
+            Dim sSearch As String = Path.Combine(sPath, sFile & sExt)
             If File.Exists(sSearch) Then
                 sMP3Name = sSearch
                 Exit For

@@ -29,7 +29,6 @@ Namespace TenTec.Windows.iGridLib
     End Enum
 
     Public Enum iGSortOrder
-        None
         Ascending
         Descending
     End Enum
@@ -566,16 +565,18 @@ Namespace TenTec.Windows.iGridLib
         End Property
 
         Public Function Add() As iGRow
-            Return Item(_grid.BaseRows.Add())
+            Dim i As Integer
+            _grid.KeepCurrent(Sub() i = _grid.BaseRows.Add())
+            Return Item(i)
         End Function
 
         Public Function Insert(index As Integer) As iGRow
-            _grid.BaseRows.Insert(index, 1)
+            _grid.KeepCurrent(Sub() _grid.BaseRows.Insert(index, 1))
             Return Item(index)
         End Function
 
         Public Sub AddRange(count As Integer)
-            _grid.BaseRows.Add(count)
+            _grid.KeepCurrent(Sub() _grid.BaseRows.Add(count))
         End Sub
 
         Public Sub RemoveAt(index As Integer)
@@ -653,6 +654,8 @@ Namespace TenTec.Windows.iGridLib
             MyBase.SelectionMode = DataGridViewSelectionMode.CellSelect
             DefaultCellStyle.WrapMode = DataGridViewTriState.True
             DefaultCellStyle.DataSourceNullValue = Nothing
+            ' Mono's grid ignores current cell and selection until its handle exists.
+            CreateHandle()
         End Sub
 
         Public ReadOnly Property Cols As iGColCollection
@@ -763,9 +766,11 @@ Namespace TenTec.Windows.iGridLib
                     If c < 0 OrElse Not Columns(c).Visible Then
                         c = If(CurrentCell IsNot Nothing, CurrentCell.ColumnIndex, -1)
                         If c < 0 OrElse Not Columns(c).Visible Then
-                            Dim first As DataGridViewColumn = Columns.GetFirstColumn(DataGridViewElementStates.Visible)
-                            If first Is Nothing Then Return
-                            c = first.Index
+                            c = -1
+                            For Each col As DataGridViewColumn In Columns
+                                If col.Visible Then c = col.Index : Exit For
+                            Next
+                            If c < 0 Then Return
                         End If
                     End If
                     CurrentCell = MyBase.Rows(rowIndex).Cells(c)
@@ -887,6 +892,40 @@ Namespace TenTec.Windows.iGridLib
             row.R.Height = h + extra
         End Sub
 
+        ' Runs an action after which the DataGridView may move the current cell on its own (it makes
+        ' the first added row current, and rebinding resets it); the current cell and selection are
+        ' put back as they were.
+        Friend Sub KeepCurrent(action As Action, Optional keepSelection As Boolean = False)
+            Dim cur As DataGridViewCell = CurrentCell
+            Dim sel As List(Of DataGridViewCell) = If(keepSelection, SelectedCells.Cast(Of DataGridViewCell)().ToList(), Nothing)
+            Dim wasPending As Boolean = _selPending
+            _quiet += 1
+            Try
+                action()
+                If CurrentCell IsNot cur Then
+                    Dim auto As DataGridViewCell = CurrentCell
+                    CurrentCell = If(cur IsNot Nothing AndAlso cur.RowIndex >= 0, cur, Nothing)
+                    If auto IsNot Nothing AndAlso auto.RowIndex >= 0 Then
+                        MyBase.Rows(auto.RowIndex).Selected = False
+                        auto.Selected = False
+                    End If
+                    If sel IsNot Nothing Then
+                        For Each c As DataGridViewCell In sel
+                            If c.RowIndex >= 0 AndAlso c.ColumnIndex >= 0 Then c.Selected = True
+                        Next
+                    End If
+                    _selPending = wasPending
+                End If
+            Finally
+                _quiet -= 1
+            End Try
+            If _quiet = 0 Then FlushEvents()
+        End Sub
+
+        Protected Overrides Sub OnBindingContextChanged(e As EventArgs)
+            KeepCurrent(Sub() MyBase.OnBindingContextChanged(e), True)
+        End Sub
+
         Private Sub FlushEvents()
             If _selPending Then
                 _selPending = False
@@ -896,6 +935,7 @@ Namespace TenTec.Windows.iGridLib
         End Sub
 
         Private Sub CheckCurRow()
+            If IsDisposed Then Return
             Dim r As DataGridViewRow = If(CurrentCell Is Nothing, Nothing, MyBase.Rows(CurrentCell.RowIndex))
             If r IsNot _lastCurRow Then
                 _lastCurRow = r
@@ -1061,6 +1101,13 @@ Namespace TenTec.Windows.iGridLib
         End Class
 
         ' ---- painting: images, ellipsis buttons and row text ----
+
+        ' Mono's grid keeps the font its cell styles had when it was created.
+        Protected Overrides Sub OnFontChanged(e As EventArgs)
+            MyBase.OnFontChanged(e)
+            DefaultCellStyle.Font = Font
+            ColumnHeadersDefaultCellStyle.Font = Font
+        End Sub
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
             If _updating > 0 Then Return

@@ -40,14 +40,15 @@ Friend Module Ui
 
     ''' <summary>
     ''' Answers the next shown form of type T (a modal dialog opened by the code under test) with
-    ''' the given action, which sets its fields and closes it.
+    ''' the given action, which sets its fields and closes it. typeName picks a form by its class
+    ''' name, for Mono's own dialogs (MessageBoxForm, DialogForm, the plain Form of InputBox).
     ''' </summary>
-    Sub WhenShown(Of T As Form)(answer As Action(Of T))
+    Sub WhenShown(Of T As Form)(answer As Action(Of T), Optional typeName As String = Nothing)
         Dim poll As New Timer With {.Interval = 50}
         AddHandler poll.Tick,
             Sub()
                 For Each f As Form In Application.OpenForms
-                    If TypeOf f Is T AndAlso f.Visible Then
+                    If TypeOf f Is T AndAlso f.Visible AndAlso (typeName Is Nothing OrElse f.GetType().Name = typeName) Then
                         poll.Stop()
                         poll.Dispose()
                         answer(DirectCast(f, T))
@@ -60,10 +61,7 @@ Friend Module Ui
 
     ''' <summary>Answers the next message box with the given button's result.</summary>
     Sub AnswerMessageBox(result As DialogResult)
-        WhenShown(Of Form)(Sub(f)
-                               If f.GetType().Name <> "MessageBoxForm" Then Return
-                               f.DialogResult = result
-                           End Sub)
+        WhenShown(Of Form)(Sub(f) f.DialogResult = result, "MessageBoxForm")
     End Sub
 
     Function TempFile(ext As String, text As String) As String

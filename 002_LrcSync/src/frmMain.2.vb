@@ -221,6 +221,8 @@ Partial Public Class frmMain
 
         ' Finally, resize the time column to fit the content
         iGridLyrics.Cols("time").AutoWidth()
+        ' The properties view counts the catalog's lines, so it is refreshed once they are loaded.
+        UpdatePropertiesView()
 
         ' Reset flag
         bDirtyFile = False

@@ -619,7 +619,7 @@ Partial Public Class frmMain
     Private Sub RefreshLyrics()
 
         If bAutoSync Then
-            If _HotLine > -1 Then ApplyRowStyle(_HotLine, True)
+            If _HotLine > -1 Then ApplyRowStyle(_HotLine, False)
             _HotLine = FindHotLyrics()
             Exit Sub
         End If

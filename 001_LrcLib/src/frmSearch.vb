@@ -403,7 +403,13 @@ Partial Public Class frmSearch
             If e.Link.LinkData IsNot Nothing Then
                 url = e.Link.LinkData.ToString()
             End If
-            System.Diagnostics.Process.Start(url)
+            ' Mono 6 on Linux no longer hands a shell start of an address to xdg-open (mono/mono#19836),
+            ' so there xdg-open is started by name.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then
+                System.Diagnostics.Process.Start("xdg-open", """" & url & """")
+            Else
+                System.Diagnostics.Process.Start(url)
+            End If
         Catch ex As Exception
             ' Any failure to start the browser is reduced to this message, and the exception text
             ' is not shown.

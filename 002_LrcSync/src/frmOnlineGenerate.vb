@@ -11,12 +11,7 @@ Public Class frmOnlineGenerate
                 url = e.Link.LinkData.ToString()
             End If
 
-            ' Shell execute opens the URL in the default browser; a URL is not an executable file.
-            Dim psi As New ProcessStartInfo With {
-                .FileName = url,
-                .UseShellExecute = True
-            }
-            Process.Start(psi)
+            ShellStart(url)
         Catch ex As Exception
             MessageBox.Show("Unable to open link.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -11,12 +11,7 @@ Public Class frmOnlineSubtitle
                 url = e.Link.LinkData.ToString()
             End If
 
-            ' Without shell execute, Start treats the URL as a program path and fails.
-            Dim psi As New ProcessStartInfo With {
-                .FileName = url,
-                .UseShellExecute = True
-            }
-            Process.Start(psi)
+            ShellStart(url)
         Catch ex As Exception
             MessageBox.Show("Unable to open link.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -583,10 +583,22 @@ Module modCommon
     End Sub
     Private Sub DoShell(targetPath As String)
         Try
-            Process.Start(targetPath)
+            ShellStart(targetPath)
         Catch ex As Exception
             MsgBox("Unable to run " & targetPath & vbCrLf & "Error: " & ex.Message, MsgBoxStyle.OkOnly, "File Error")
         End Try
+    End Sub
+    ''' <summary>
+    ''' Opens an address or file as the shell does. Mono 6 on Linux no longer hands a shell start
+    ''' of an address to xdg-open ("Cannot find the specified file", mono/mono#19836), so there
+    ''' xdg-open is started by name.
+    ''' </summary>
+    Public Sub ShellStart(target As String)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", """" & target & """")
+        Else
+            Process.Start(target)
+        End If
     End Sub
     ''' <summary>
     ''' Returns the DPI scale factor relative to the 96 DPI baseline.

@@ -38,7 +38,7 @@ Namespace ABX.VideoPlayer
             _LastErrorString = ""
             Try
                 Using f As TagLib.File = TagLib.File.Create(path)
-                    Media.Length = f.Properties.Duration
+                    Media.Length = AudioGenie4.Length(f)
                     Has.Audio = (f.Properties.MediaTypes And TagLib.MediaTypes.Audio) <> 0
                     Has.AudioOnly = Has.Audio AndAlso (f.Properties.MediaTypes And TagLib.MediaTypes.Video) = 0
                 End Using

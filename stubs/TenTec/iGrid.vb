@@ -62,56 +62,52 @@ Namespace TenTec.Windows.iGridLib
         AutoExpandRowsWithTextMore
     End Enum
 
-    Public Class iGRequestEditEventArgs
+    ' The cell an event is about; the event classes below add what their handlers read.
+    Public Class iGCellEventArgs
         Inherits EventArgs
         Public ReadOnly RowIndex As Integer
         Public ReadOnly ColIndex As Integer
-        Public DoDefault As Boolean = True
         Public Sub New(rowIndex As Integer, colIndex As Integer)
             Me.RowIndex = rowIndex
             Me.ColIndex = colIndex
+        End Sub
+    End Class
+
+    Public Class iGRequestEditEventArgs
+        Inherits iGCellEventArgs
+        Public DoDefault As Boolean = True
+        Public Sub New(rowIndex As Integer, colIndex As Integer)
+            MyBase.New(rowIndex, colIndex)
         End Sub
     End Class
 
     Public Class iGAfterCommitEditEventArgs
-        Inherits EventArgs
-        Public ReadOnly RowIndex As Integer
-        Public ReadOnly ColIndex As Integer
+        Inherits iGCellEventArgs
         Public Sub New(rowIndex As Integer, colIndex As Integer)
-            Me.RowIndex = rowIndex
-            Me.ColIndex = colIndex
+            MyBase.New(rowIndex, colIndex)
         End Sub
     End Class
 
     Public Class iGCellMouseDownEventArgs
-        Inherits EventArgs
-        Public ReadOnly RowIndex As Integer
-        Public ReadOnly ColIndex As Integer
+        Inherits iGCellEventArgs
         Public ReadOnly Button As MouseButtons
         Public Sub New(rowIndex As Integer, colIndex As Integer, button As MouseButtons)
-            Me.RowIndex = rowIndex
-            Me.ColIndex = colIndex
+            MyBase.New(rowIndex, colIndex)
             Me.Button = button
         End Sub
     End Class
 
     Public Class iGCellDoubleClickEventArgs
-        Inherits EventArgs
-        Public ReadOnly RowIndex As Integer
-        Public ReadOnly ColIndex As Integer
+        Inherits iGCellEventArgs
         Public Sub New(rowIndex As Integer, colIndex As Integer)
-            Me.RowIndex = rowIndex
-            Me.ColIndex = colIndex
+            MyBase.New(rowIndex, colIndex)
         End Sub
     End Class
 
     Public Class iGEllipsisButtonClickEventArgs
-        Inherits EventArgs
-        Public ReadOnly RowIndex As Integer
-        Public ReadOnly ColIndex As Integer
+        Inherits iGCellEventArgs
         Public Sub New(rowIndex As Integer, colIndex As Integer)
-            Me.RowIndex = rowIndex
-            Me.ColIndex = colIndex
+            MyBase.New(rowIndex, colIndex)
         End Sub
     End Class
 

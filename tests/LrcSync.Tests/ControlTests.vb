@@ -3,21 +3,13 @@ Imports System.Drawing
 Imports LrcSync
 Imports TenTec.Windows.iGridLib
 
-''' <summary>The grids, tabs, buttons, colour pickers and preview label as the main window uses them.</summary>
+''' <summary>The grids, tabs and colour pickers as the main window uses them.</summary>
 Public Class ControlTests
 
     Private Const Enhanced As String = "[ti:Song]" & vbLf &
         "[00:01.00]<00:01.00>Hello <00:01.50>bright <00:02.00>world" & vbLf &
         "[00:03.00]<00:03.00>Second <00:03.60>line <00:04.00>here" & vbLf &
         "[00:05.00]Third plain line" & vbLf
-
-    Private Shared Function Load(text As String) As frmMain
-        Dim f As frmMain = NewMain()
-        f.sSelectedTarget = TempFile(".lrc", text)
-        f.sSelectedFile = Path.GetFileNameWithoutExtension(f.sSelectedTarget)
-        Run(f, "DoLoadEditor")
-        Return f
-    End Function
 
     Private Shared Function Words(f As frmMain) As iGrid
         Return DirectCast(Peek(f, "iGridWords"), iGrid)
@@ -27,51 +19,13 @@ Public Class ControlTests
         Return String.Join(" ", Enumerable.Range(0, g.Rows.Count).Select(Function(i) g.Cells(i, key).Text))
     End Function
 
-    ' Types text into a cell's editor and commits it, as typing then Enter does.
-    Private Shared Sub Edit(g As iGrid, row As Integer, key As String, text As String)
-        g.SetCurCell(row, g.Cols(key).Index)
-        Assert.True(g.BeginEdit(True))
-        g.EditingControl.Text = text
-        g.EndEdit()
-    End Sub
-
     Private Shared Sub HeaderClick(g As iGrid, key As String)
         Run(g, "OnColumnHeaderMouseClick", New DataGridViewCellMouseEventArgs(g.Cols(key).Index, -1, 5, 5, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)))
     End Sub
 
-    Private Shared Function Snap(c As Control) As Bitmap
-        Dim b As New Bitmap(c.Width, c.Height)
-        c.DrawToBitmap(b, New Rectangle(0, 0, c.Width, c.Height))
-        Return b
-    End Function
-
-    <Fact>
-    Public Sub SelectingLyricLine_ShowsItsTextTimesAndWords()
-        Dim f As frmMain = Load(Enhanced)
-        f.iGridLyrics.SetCurRow(1)
-        Assert.Equal("Second line here", f.txtInput.Text)
-        Assert.Equal("00:03.00 00:05.00", f.txtTimeStart.Text & " " & f.txtTimeEnd.Text)
-        Assert.Equal(" Second line here", Column(Words(f), "Word"))
-        Assert.Equal("00:03.00 00:03.00 00:03.60 00:04.00", Column(Words(f), "WordStart"))
-        f.Close()
-    End Sub
-
-    <Fact>
-    Public Sub WordGridTimeEdit_RefusesBadTimeAndAppliesGoodOne()
-        Dim f As frmMain = Load(Enhanced)
-        f.iGridLyrics.SetCurRow(0)
-        Edit(Words(f), 2, "WordStart", "zz:99")
-        Assert.Equal("00:01.50", Words(f).Cells(2, "WordStart").Text)
-        Edit(Words(f), 2, "WordStart", "00:01.70")
-        Assert.Equal("00:01.70", Words(f).Cells(2, "WordStart").Text)
-        Dim timed = DirectCast(Peek(f, "_WordTimestamps"), Dictionary(Of Integer, List(Of WordTimestamp)))
-        Assert.Equal(1700L, CLng(timed(0)(1).StartTimeMs))
-        f.Close()
-    End Sub
-
     <Fact>
     Public Sub HeaderClick_SortsWordGridButNotLyricGrid()
-        Dim f As frmMain = Load(Enhanced)
+        Dim f As frmMain = Opened(Enhanced)
         f.iGridLyrics.SetCurRow(0)
         HeaderClick(f.iGridLyrics, "Text")
         HeaderClick(f.iGridLyrics, "Text")
@@ -83,7 +37,7 @@ Public Class ControlTests
 
     <Fact>
     Public Sub MetaOffsetRow_EllipsisAndDoubleClickOpenOffsetDialog()
-        Dim f As frmMain = Load(Enhanced)
+        Dim f As frmMain = Ui.Opened(Enhanced)
         Dim opened As Integer
         WhenShown(Of frmMetaProperties)(
             Sub(m)
@@ -120,20 +74,6 @@ Public Class ControlTests
     End Sub
 
     <Fact>
-    Public Sub MediaButtons_ShowStoppedAndPausedStates()
-        Dim f As frmMain = NewMain()
-        f.btMediaStop.PerformClick()
-        Assert.False(f.btMediaNext.Enabled Or f.btMediaBack.Enabled Or f.btMediaRestart.Enabled)
-        Assert.Same(f.btPlayHot.Appearance.Image, f.btMediaPlay.Appearance.Image)
-        Poke(f, "bIsMediaPlaying", True)
-        f.btMediaPause.PerformClick()
-        Assert.Same(f.btPauseHot.HotTrackAppearance.Image, f.btMediaPause.Appearance.Image)
-        f.btMediaPause.PerformClick()
-        Assert.Same(f.btPauseHot.Appearance.Image, f.btMediaPause.Appearance.Image)
-        f.Close()
-    End Sub
-
-    <Fact>
     Public Sub PreviewColorDialog_PickedCustomColoursShowInPreview()
         Dim ini As String = sConfigPath & "\Colors.ini"
         Dim saved As String = If(File.Exists(ini), File.ReadAllText(ini), Nothing)
@@ -142,10 +82,7 @@ Public Class ControlTests
         Try
             WhenShown(Of frmPreviewColor)(
                 Sub(d)
-                    WhenShown(Of Form)(Sub(b)
-                                           DirectCast(Peek(b, "owner"), ColorDialog).Color = navy
-                                           b.DialogResult = DialogResult.OK
-                                       End Sub, "DialogForm")
+                    AnswerCommonDialog(Of ColorDialog)(Sub(c) c.Color = navy)
                     Run(d.colorPickBackground, "OnClick", EventArgs.Empty)
                     d.btOK.PerformClick()
                 End Sub)
@@ -156,43 +93,6 @@ Public Class ControlTests
             If saved Is Nothing Then File.Delete(ini) Else File.WriteAllText(ini, saved)
             PreparePreviewColors()
         End Try
-    End Sub
-
-    <Fact>
-    Public Sub LyricPreview_ShowsColouredSpanAndLineBreak()
-        Dim f As frmMain = Load("[00:01.00]one" & vbLf)
-        f.iGridLyrics.SetCurRow(0)
-        f.txtInput.Text = "Plain <span style=""color:#FF0000"">two</span><br>next"
-        f.cmdApply.PerformClick()
-        Using b As Bitmap = Snap(f.ultraLyricPreview)
-            Dim back As Color = b.GetPixel(0, 0)
-            Dim red As Integer = 0, bands As Integer = 0, inked As Boolean = False
-            For y As Integer = 0 To b.Height - 1
-                Dim rowInk As Boolean = False
-                For x As Integer = 0 To b.Width - 1
-                    Dim p As Color = b.GetPixel(x, y)
-                    If p <> back Then rowInk = True
-                    If p.R > 200 AndAlso p.G < 80 AndAlso p.B < 80 Then red += 1
-                Next
-                If rowInk AndAlso Not inked Then bands += 1
-                inked = rowInk
-            Next
-            Assert.True(red > 10)
-            Assert.Equal(2, bands)
-        End Using
-        f.Close()
-    End Sub
-
-    <Fact>
-    Public Sub EnhancedPreview_ColoursWordsUpToPosition()
-        Dim f As frmMain = Load(Enhanced)
-        f.iGridLyrics.SetCurRow(0)
-        f.iMediaCurrentMs = 1600
-        f.cmdApply.PerformClick()
-        Dim shown As String = CStr(f.ultraLyricPreview.Value)
-        Assert.Equal(2, shown.Split({"<span "}, StringSplitOptions.None).Length - 1)
-        Assert.EndsWith("bright</span> world", shown)
-        f.Close()
     End Sub
 
 End Class

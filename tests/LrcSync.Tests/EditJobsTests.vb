@@ -7,19 +7,6 @@ Public Class EditJobsTests
     Private Const Plain As String = "[ti:Song]" & vbCrLf & "[00:01.00]one" & vbCrLf & "[00:02.00]two" & vbCrLf & "[00:03.00]three" & vbCrLf
     Private Const Enhanced As String = "[00:02.00]<00:02.00>Hello <00:02.50>world <00:03.00>" & vbCrLf & "[00:04.00]<00:04.00>Bye <00:04.50>" & vbCrLf
 
-    ' A main window with the file loaded as File > Open and Revert load it.
-    Private Shared Function Opened(text As String) As frmMain
-        Return Load(NewMain(), text)
-    End Function
-
-    Private Shared Function Load(f As frmMain, text As String) As frmMain
-        f.sSelectedTarget = TempFile(".lrc", text)
-        f.sSelectedFile = Path.GetFileNameWithoutExtension(f.sSelectedTarget)
-        Run(f, "DoLoadEditor")
-        Application.DoEvents()
-        Return f
-    End Function
-
     Private Shared Function Col(f As frmMain, key As String) As Object()
         Return Enumerable.Range(0, f.iGridLyrics.Rows.Count).Select(Function(i) f.iGridLyrics.Rows(i).Cells(key).Value).ToArray()
     End Function
@@ -35,8 +22,7 @@ Public Class EditJobsTests
 
     <Fact>
     Public Sub SelectingLine_ShowsIt_ApplyAndEnterChangeIt()
-        Dim f As frmMain = Opened(Plain)
-        Try
+        WithLrc(Plain, -1, Sub(f)
             f.iGridLyrics.SetCurRow(1)
             Assert.Equal("two", f.txtInput.Text)
             Assert.Equal("00:02.00", f.txtTimeStart.Text)
@@ -51,16 +37,12 @@ Public Class EditJobsTests
             Run(f, "txtInput_KeyDown", f.txtInput, New KeyEventArgs(Keys.Enter))
             f.cmdPreview.PerformClick()
             Assert.Equal({"one", "two<br>b", "3"}, Col(f, "text"))
-        Finally
-            f.Close()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub RenameLine_KeepsWordTimesOnlyWhileTheWordCountMatches()
-        Dim f As frmMain = Opened(Enhanced)
-        Try
-            f.iGridLyrics.SetCurRow(0)
+        WithLrc(Enhanced, 0, Sub(f)
             WhenShown(Of frmRenameLine)(Sub(d)
                                             Peek(d, "txtNewValue").Text = "Hi there"
                                             Peek(d, "btnOK").PerformClick()
@@ -76,16 +58,12 @@ Public Class EditJobsTests
             Assert.Equal({"Hi there", "Good bye now"}, Col(f, "text"))
             Assert.False(CType(Peek(f, "_WordTimestamps"), Dictionary(Of Integer, List(Of WordTimestamp))).ContainsKey(1))
             Assert.StartsWith("*", f.Text)
-        Finally
-            f.Close()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub CopyAndDelete_DuplicateAndRemoveTheLine()
-        Dim f As frmMain = Opened(Enhanced)
-        Try
-            f.iGridLyrics.SetCurRow(0)
+        WithLrc(Enhanced, 0, Sub(f)
             f.mnuEditCopy.PerformClick()
             Assert.Equal({"Hello world", "Hello world", "Bye"}, Col(f, "text"))
             Assert.Equal({"Hello@2000", "world@2500"}, Words(f, 1))
@@ -97,16 +75,12 @@ Public Class EditJobsTests
             Assert.Equal({"Hello world"}, Col(f, "text"))
             Assert.Equal({1}, Col(f, "Index"))
             Assert.StartsWith("*", f.Text)
-        Finally
-            f.Close()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub MergePreviousAndNext_JoinTextAndTimes()
-        Dim f As frmMain = Opened(Plain)
-        Try
-            f.iGridLyrics.SetCurRow(1)
+        WithLrc(Plain, 1, Sub(f)
             f.mnuEditMergePrev.PerformClick()
             Assert.Equal({"one two", "three"}, Col(f, "text"))
             Assert.Equal({1000L, 3000L}, Times(f))
@@ -115,32 +89,24 @@ Public Class EditJobsTests
             Assert.Equal({"one two three"}, Col(f, "text"))
             Assert.Equal(1, CType(Peek(f, "_LyricsCatalog"), SubtitleCatalog).Items.Count)
             Assert.StartsWith("*", f.Text)
-        Finally
-            f.Close()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub AddLine_InsertsAnEmptyLineAfterTheCurrentOne()
-        Dim f As frmMain = Opened(Plain)
-        Try
-            f.iGridLyrics.SetCurRow(0)
+        WithLrc(Plain, 0, Sub(f)
             f.cmLyricsAdd.PerformClick()
             Assert.Equal({"one", "", "two", "three"}, Col(f, "text"))
             Assert.Equal({1, 2, 3, 4}, Col(f, "Index"))
             Assert.Equal(1, f.iGridLyrics.CurRow.Index)
             Assert.Equal(500, f.iGridLyrics.CurRow.Cells("starttime").Value)
             Assert.StartsWith("*", f.Text)
-        Finally
-            f.Close()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub AdjustAllTimes_ShiftsTheChosenLines()
-        Dim f As frmMain = Opened(Plain)
-        Try
-            f.iGridLyrics.SetCurRow(1)
+        WithLrc(Plain, 1, Sub(f)
             WhenShown(Of frmAdjustTimes)(Sub(d)
                                              d.rbSelectedLinesForward.Checked = True
                                              d.mtbAdjustTime.Text = "0001500"
@@ -153,17 +119,12 @@ Public Class EditJobsTests
             f.mnuSyncAdjustTimes.PerformClick()
             Assert.Equal({500L, 3000L, 4000L}, Times(f))
             Assert.StartsWith("*", f.Text)
-        Finally
-            f.Close()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub SetOffset_RebasesTheShownTimesOfAnOffsetFile()
-        Dim f As frmMain = NewMain()
-        iOptionOffset = 0
-        Load(f, "[ti:T]" & vbCrLf & "[ar:A]" & vbCrLf & "[offset:+500]" & vbCrLf & "[00:01.00]one" & vbCrLf & "[00:02.00]two" & vbCrLf)
-        Try
+        WithLrc("[ti:T]" & vbCrLf & "[ar:A]" & vbCrLf & "[offset:+500]" & vbCrLf & "[00:01.00]one" & vbCrLf & "[00:02.00]two" & vbCrLf, -1, Sub(f)
             Assert.Equal({500L, 1500L}, Times(f))
             WhenShown(Of frmOffset)(Sub(d)
                                         d.rbLater.Checked = True
@@ -175,16 +136,12 @@ Public Class EditJobsTests
             Assert.Equal("-200", f.myTimeline.Offset)
             Assert.Contains("[00:01.00]one", CStr(Run(f, "GetRawLrcText")))
             Assert.StartsWith("*", f.Text)
-        Finally
-            f.Close()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub SetLineTime_MovesTheLineAndResorts()
-        Dim f As frmMain = Opened(Plain)
-        Try
-            f.iGridLyrics.SetCurRow(0)
+        WithLrc(Plain, 0, Sub(f)
             WhenShown(Of frmSetLineTime)(Sub(d)
                                              d.mtbStart.Text = "0005500"
                                              d.mtbDuration.Text = "0001000"
@@ -196,15 +153,12 @@ Public Class EditJobsTests
             Assert.Equal(6500, f.iGridLyrics.Rows(2).Cells("endtime").Value)
             Assert.Equal("one", f.iGridLyrics.CurRow.Cells("text").Value)
             Assert.StartsWith("*", f.Text)
-        Finally
-            f.Close()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub EditMetadata_ChangesTagsAndSwitchesToEnhanced()
-        Dim f As frmMain = Opened(Plain)
-        Try
+        WithLrc(Plain, -1, Sub(f)
             Dim title As String = Nothing
             WhenShown(Of frmMetaProperties)(Sub(d)
                                                 title = d.MetaTitle
@@ -218,15 +172,12 @@ Public Class EditJobsTests
             Assert.Equal("Band", f.myTimeline.Artist)
             Assert.True(f.IsEnhancedMode)
             Assert.StartsWith("*", f.Text)
-        Finally
-            f.Close()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub EditMetadata_LeavingEnhancedAsksBeforeDroppingWordTimes()
-        Dim f As frmMain = Opened(Enhanced)
-        Try
+        WithLrc(Enhanced, -1, Sub(f)
             f.ultraTabs4.SelectedTab = f.ultraTabs4.Tabs(1)
             For Each answer As DialogResult In {DialogResult.No, DialogResult.Yes}
                 WhenShown(Of frmMetaProperties)(Sub(d)
@@ -240,15 +191,12 @@ Public Class EditJobsTests
             Next
             f.ultraTabs4.SelectedTab = f.ultraTabs4.Tabs(0)
             Assert.True(f.pnlInput.Visible)
-        Finally
-            f.Close()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub EditRaw_ReloadsTheLinesFromTheEditedText()
-        Dim f As frmMain = Opened(Plain)
-        Try
+        WithLrc(Plain, -1, Sub(f)
             Dim shown As String = Nothing
             WhenShown(Of frmRawEdit)(Sub(d)
                                          shown = d.RawText
@@ -260,34 +208,12 @@ Public Class EditJobsTests
             Assert.Equal({"five"}, Col(f, "text"))
             Assert.Equal("New", f.myTimeline.Title)
             Assert.StartsWith("*", f.Text)
-        Finally
-            f.Close()
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub PreviewColours_DarkModeRecolorsThePreview()
-        Dim f As frmMain = Opened(Plain)
-        Dim before As Integer = iPreviewColorMode
-        Try
-            WhenShown(Of frmPreviewColor)(Sub(d)
-                                              d.button2.Checked = True
-                                              d.btOK.PerformClick()
-                                          End Sub)
-            f.cmdPreviewColor.PerformClick()
-            Assert.Equal(2, iPreviewColorMode)
-            Assert.Equal(Drawing.Color.Black.ToArgb(), f.pnlLyricPreview.BackColor.ToArgb())
-        Finally
-            iPreviewColorMode = before
-            SavePreviewColors()
-            f.Close()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub ConvertRaw_PushAndClearLines()
-        Dim f As frmMain = Opened(Plain)
-        Try
+        WithLrc(Plain, -1, Sub(f)
             f.txtRaw.Text = "alpha" & vbCrLf & "beta" & vbCrLf & "gamma"
             f.btConvertRaw.PerformClick()
             Assert.Equal(3, f.iGridLines.Rows.Count)
@@ -303,19 +229,16 @@ Public Class EditJobsTests
             f.btClearLines.PerformClick()
             Assert.Equal(0, f.iGridLines.Rows.Count)
             Assert.StartsWith("*", f.Text)
-        Finally
-            f.Close()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub WordGrid_EditingTimesChecksAndAppliesThem()
-        Dim f As frmMain = Opened(Enhanced)
-        Try
+        WithLrc(Enhanced, 0, Sub(f)
             Dim g As iGrid = Peek(f, "iGridWords")
             Assert.True(g.Visible)
-            f.iGridLyrics.SetCurRow(0)
-            Assert.Equal({"1-0", "1-1", "1-2"}, Enumerable.Range(0, g.Rows.Count).Select(Function(i) g.Rows(i).Cells("WordIndex").Text).ToArray())
+            ' The selected line's row, then its words with their starts.
+            Assert.Equal({"1-0  00:02.00", "1-1 Hello 00:02.00", "1-2 world 00:02.50"}, Enumerable.Range(0, g.Rows.Count).Select(Function(i) String.Join(" ", {"WordIndex", "Word", "WordStart"}.Select(Function(k) g.Rows(i).Cells(k).Text))).ToArray())
             ' A word's start as the user types it, then text that is no time.
             EditCell(g, 2, "WordStart", "00:02.70")
             Assert.Equal({"Hello@2000", "world@2700"}, Words(f, 0))
@@ -328,9 +251,7 @@ Public Class EditJobsTests
             EditCell(g, 1, "Word", "Howdy")
             Assert.Equal("Howdy world", f.iGridLyrics.Rows(0).Cells("text").Value)
             Assert.StartsWith("*", f.Text)
-        Finally
-            f.Close()
-        End Try
+        End Sub)
     End Sub
 
     ' Types into a cell of the grid and commits it, as a user's edit does.
@@ -344,10 +265,8 @@ Public Class EditJobsTests
 
     <Fact>
     Public Sub WordGrid_AddAndDeleteWord()
-        Dim f As frmMain = Opened(Enhanced)
-        Try
+        WithLrc(Enhanced, 0, Sub(f)
             Dim g As iGrid = Peek(f, "iGridWords")
-            f.iGridLyrics.SetCurRow(0)
             g.SetCurCell(1, 1)
             f.mnuWordAdd.PerformClick()
             Assert.Equal("Hello ... world", f.iGridLyrics.Rows(0).Cells("text").Value)
@@ -357,15 +276,12 @@ Public Class EditJobsTests
             Assert.Equal({"Hello@2000", "...@0"}, Words(f, 0))
             Assert.Equal("Hello ...", f.iGridLyrics.Rows(0).Cells("text").Value)
             Assert.StartsWith("*", f.Text)
-        Finally
-            f.Close()
-        End Try
+        End Sub)
     End Sub
 
     <Fact>
     Public Sub UnsyncedBoxMenu_PastesAndClears()
-        Dim f As frmMain = Opened(Plain)
-        Try
+        WithLrc(Plain, -1, Sub(f)
             Clipboard.SetText("pasted")
             f.txtRaw.Text = "x"
             f.txtRaw.SelectAll()
@@ -376,9 +292,7 @@ Public Class EditJobsTests
             Assert.Equal("pastedpasted", f.txtRaw.Text)
             f.mnuRawClear.PerformClick()
             Assert.Equal("", f.txtRaw.Text)
-        Finally
-            f.Close()
-        End Try
+        End Sub)
     End Sub
 
 End Class

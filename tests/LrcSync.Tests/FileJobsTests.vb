@@ -26,14 +26,6 @@ Public Class FileJobsTests
         Watch.Dispose()
     End Sub
 
-    Private Shared Function Open(lrc As String) As frmMain
-        Dim f As frmMain = NewMain()
-        iOptionOffset = 0
-        f.sSelectedTarget = lrc
-        Run(f, "DoLoadEditor")
-        Return f
-    End Function
-
     Private Shared Sub FileNew(f As frmMain, kind As Func(Of frmNew, RadioButton), lrc As String, Optional txt As String = "")
         WhenShown(Of frmNew)(Sub(d)
                                  kind(d).Checked = True
@@ -79,7 +71,7 @@ Public Class FileJobsTests
     Public Sub SaveAndRevert_PlainFileKeepsTagsOffsetAndTimes()
         Dim lrc As String = TempFile(".lrc", "[ti:Song]" & vbLf & "[ar:Singer]" & vbLf & "[offset:+500]" & vbLf & "[00:01.00]First" & vbLf & "[00:03.50]Second" & vbLf)
         WatchBoxes()
-        Dim f As frmMain = Open(lrc)
+        Dim f As frmMain = LoadLrc(NewMain(), lrc)
         Try
             f.iGridLyrics.Rows(0).Cells("text").Value = "Changed"
             f.mnuFileSave.PerformClick()
@@ -104,7 +96,7 @@ Public Class FileJobsTests
         Dim words As String = "[00:02.00]<00:02.00>Hello <00:02.50>world <00:03.00>"
         Dim lrc As String = TempFile(".lrc", "[ti:Enh]" & vbLf & "[offset:+500]" & vbLf & words & vbLf)
         WatchBoxes()
-        Dim f As frmMain = Open(lrc)
+        Dim f As frmMain = LoadLrc(NewMain(), lrc)
         Try
             Assert.True(f.IsEnhancedMode)
             f.sSelectedTarget = lrc & ".copy.lrc"
@@ -126,8 +118,7 @@ Public Class FileJobsTests
         Try
             f.mnuFileRevert.PerformClick()        ' nothing saved yet
             Dim lrc As String = TempFile(".lrc", "[00:01.00]Line" & vbLf)
-            f.sSelectedTarget = lrc
-            Run(f, "DoLoadEditor")
+            LoadLrc(f, lrc)
             File.Delete(lrc)
             f.mnuFileRevert.PerformClick()        ' the file went away
             Assert.Equal("Line", f.iGridLyrics.Rows(0).Cells("text").Value)
@@ -146,25 +137,15 @@ Public Class FileJobsTests
     Public Sub Dialogs_OpenAndClose_AndExitClosesTheWindow()
         WatchBoxes()
         Dim f As frmMain = NewMain()
-        Dim shown As New List(Of String)
+        Dim shown As String = Nothing
         WhenShown(Of frmFileOptions)(Sub(d)
-                                         shown.Add(d.Text)
+                                         shown = d.Text
                                          d.btOK.PerformClick()
                                      End Sub)
         f.mnuFileOptions.PerformClick()
-        WhenShown(Of frmOnlineGenerate)(Sub(d)
-                                            shown.Add(d.Text)
-                                            d.Close()
-                                        End Sub)
-        f.mnuOnlineGenerate.PerformClick()
-        WhenShown(Of frmOnlineSubtitle)(Sub(d)
-                                            shown.Add(d.Text)
-                                            d.Close()
-                                        End Sub)
-        f.mnuOnlineSubtitle.PerformClick()
         f.mnuFileExit.PerformClick()
         Assert.True(f.IsDisposed)
-        Assert.Equal(3, shown.Count)
+        Assert.NotNull(shown)
         Assert.Empty(Boxes)
     End Sub
 
@@ -197,7 +178,7 @@ Public Class FileJobsTests
     <Fact>
     Public Sub SecondStart_RemembersRecentFileLanguageFontsAndColours()
         Dim lrc As String = TempFile(".lrc", "[00:01.00]Hi" & vbLf)
-        Dim f As frmMain = Open(lrc)
+        Dim f As frmMain = LoadLrc(NewMain(), lrc)
         Dim g As frmMain = Nothing
         Try
             f.mnuLanguageHeb.PerformClick()

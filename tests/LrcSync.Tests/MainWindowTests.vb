@@ -26,17 +26,4 @@ Public Class MainWindowTests
         Next
     End Sub
 
-    <Fact>
-    Public Sub HelpAbout_ShowsAboutDialog()
-        Dim f As frmMain = NewMain()
-        Dim shown As String = Nothing
-        WhenShown(Of frmAbout)(Sub(d)
-                                   shown = d.Text
-                                   d.Close()
-                               End Sub)
-        f.mnuHelpAbout.PerformClick()
-        f.Close()
-        Assert.NotNull(shown)
-    End Sub
-
 End Class

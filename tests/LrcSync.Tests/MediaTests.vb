@@ -15,10 +15,7 @@ Public Class MediaTests
 
     ' The main window with the lyrics open and the media loaded as the media link loads a chosen file.
     Private Shared Function Opened(media As String, Optional lrc As String = Song) As frmMain
-        Dim f As frmMain = NewMain()
-        f.sSelectedTarget = TempFile(".lrc", lrc)
-        f.sSelectedFile = Path.GetFileNameWithoutExtension(f.sSelectedTarget)
-        Run(f, "DoLoadEditor")
+        Dim f As frmMain = Ui.Opened(lrc)
         LoadMedia(f, media)
         Return f
     End Function
@@ -59,6 +56,12 @@ Public Class MediaTests
             Assert.Equal("[0:06]", f.lblTotalTime.Text)
             f.btMediaPause.PerformClick()
             Assert.True(f.myPlayer.Paused)
+            Assert.Same(f.btPauseHot.HotTrackAppearance.Image, f.btMediaPause.Appearance.Image)
+            ' Pause again goes on playing.
+            f.btMediaPause.PerformClick()
+            Assert.False(f.myPlayer.Paused)
+            Assert.Same(f.btPauseHot.Appearance.Image, f.btMediaPause.Appearance.Image)
+            f.btMediaPause.PerformClick()
             f.cbMediaSpeed.SelectedItem = "200%"
             Assert.Equal(2.0F, f.myPlayer.Speed.Rate)
             f.trackProgress.Value = 4000
@@ -70,7 +73,8 @@ Public Class MediaTests
             Assert.False(f.myPlayer.Paused)
             f.btMediaStop.PerformClick()
             Assert.False(f.myPlayer.Playing)
-            Assert.False(f.btMediaRestart.Enabled)
+            Assert.False(f.btMediaNext.Enabled Or f.btMediaBack.Enabled Or f.btMediaRestart.Enabled)
+            Assert.Same(f.btPlayHot.Appearance.Image, f.btMediaPlay.Appearance.Image)
         Finally
             f.Close()
         End Try

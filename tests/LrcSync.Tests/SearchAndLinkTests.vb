@@ -21,10 +21,6 @@ Public Class LrcLibServer
         Environment.SetEnvironmentVariable("LRCLIB_BASE_URL", BaseUrl)
     End Sub
 
-    Public Shared Function RepoPath(rel As String) As String
-        Return Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../..", rel))
-    End Function
-
     Public Sub Dispose() Implements IDisposable.Dispose
         _Server.Kill()
         _Server.Dispose()
@@ -118,18 +114,16 @@ Public Class SearchAndLinkTests
     Public Sub OnlineSearch_WarnsWithEmptyBoxes_AndShowsTheServersError()
         Dim f As frmMain = NewMain()
         Dim boxes As New List(Of String), status As String = Nothing
+        Dim note As Action(Of Form) = Sub(m)
+                                          boxes.Add(m.Text)
+                                          m.Close()
+                                      End Sub
         WhenShown(Of Form)(Sub(d)
-                               WhenShown(Of Form)(Sub(m)
-                                                      boxes.Add(m.Text)
-                                                      m.Close()
-                                                  End Sub, "MessageBoxForm")
+                               WhenShown(note, "MessageBoxForm")
                                Search(d)
                                Peek(d, "txtArtist").Text = "Anna"
                                Environment.SetEnvironmentVariable("LRCLIB_BASE_URL", _Server.BaseUrl & "/nothing-here")
-                               WhenShown(Of Form)(Sub(m)
-                                                      boxes.Add(m.Text)
-                                                      m.Close()
-                                                  End Sub, "MessageBoxForm")
+                               WhenShown(note, "MessageBoxForm")
                                Search(d)
                                Environment.SetEnvironmentVariable("LRCLIB_BASE_URL", _Server.BaseUrl)
                                status = Peek(d, "lblStatus").Text
@@ -144,9 +138,7 @@ Public Class SearchAndLinkTests
 
     <Fact>
     Public Sub Links_HandTheirOwnAddressToTheBrowser()
-        Dim log As String = Path.Combine(Path.GetTempPath(), "lrcsync-open-" & Guid.NewGuid().ToString("N") & ".log")
-        Environment.SetEnvironmentVariable("LRCSYNC_OPEN_LOG", log)
-        Environment.SetEnvironmentVariable("PATH", LrcLibServer.RepoPath("stubs/host") & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Dim log As String = HostLog()
         Dim errors As Integer = 0, watching As Boolean = True
         WhenShown(Of Form)(Sub(m)
                                If Not watching Then Return
@@ -167,13 +159,10 @@ Public Class SearchAndLinkTests
         click(f.mnuOnlineSubtitle, "frmOnlineSubtitle", "lnkNikse")
         click(SearchItem(f), "frmSearch", "lnkWebInterface")
         CloseMain(f)
-        Dim until As Date = Now.AddSeconds(10)
-        While (Not File.Exists(log) OrElse File.ReadAllLines(log).Length < 4) AndAlso Now < until
-            Threading.Thread.Sleep(100)
-        End While
+        Dim opened As String() = LogLines(log, 4)
 
         watching = False
-        Assert.Equal({"https://ffmpeg.org", "https://lrclib.net/", "https://www.nikse.dk", "https://www.quicklrc.com"}, File.ReadAllLines(log).OrderBy(Function(x) x))
+        Assert.Equal({"https://ffmpeg.org", "https://lrclib.net/", "https://www.nikse.dk", "https://www.quicklrc.com"}, opened.OrderBy(Function(x) x))
         Assert.Equal(0, errors)
     End Sub
 

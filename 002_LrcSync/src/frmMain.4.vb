@@ -266,14 +266,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub DoMediaStop()
-        UnsetPauseTrigger()
-        btMediaPlay.Appearance.Image = btPlayHot.Appearance.Image
-        btMediaPause.Appearance.Image = btPauseHot.Appearance.Image
-        btMediaRestart.Enabled = False
-        btMediaBack.Enabled = False
-        btMediaNext.Enabled = False
-        tmrLyrics.Enabled = False
-        bIsMediaPlaying = False
+        DoPlayerEnded()
         myPlayer.Stop()
 
         _positionSlider.Refresh()
@@ -281,7 +274,7 @@ Partial Public Class frmMain
         iMediaCurrentMs = 0
     End Sub
 
-    ' Playback has ended by itself: the play state is reset as DoMediaStop does, without the player.
+    ' Resets the play state when playback ends; DoMediaStop also stops the player.
     Private Sub DoPlayerEnded()
         UnsetPauseTrigger()
         btMediaPlay.Appearance.Image = btPlayHot.Appearance.Image

@@ -4,6 +4,7 @@ Imports System.Drawing.Drawing2D
 ''' 波形可视化渲染引擎 — 在用户提供的 PictureBox 上绘制波形与歌词区间
 ''' </summary>
 Public Class WaveformRenderer
+    Implements IMessageFilter
 
     Public Event SeekRequested(sender As Object, positionMs As Double)
 
@@ -87,6 +88,8 @@ Public Class WaveformRenderer
         ' The mouse handlers come from WithEvents and follow the field assignment on their
         ' own.
         AddHandler _pictureBox.Paint, AddressOf PictureBox_Paint
+        Application.RemoveMessageFilter(Me)
+        Application.AddMessageFilter(Me)
         ' Clearing Image leaves only what Paint draws on the control.
         _pictureBox.Image = Nothing
         _pictureBox.Invalidate()
@@ -623,6 +626,21 @@ Public Class WaveformRenderer
         ClampViewStart()
         Render()
     End Sub
+
+    ''' <summary>
+    ''' Mono hands wheel turns to the focused control, and the PictureBox never has focus, so
+    ''' the turns are taken from the message loop while the pointer is over the waveform.
+    ''' </summary>
+    Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+        Const WM_MOUSEWHEEL As Integer = &H20A
+        If m.Msg <> WM_MOUSEWHEEL OrElse Not _isInitialized OrElse Not _pictureBox.IsHandleCreated Then Return False
+        Dim pt As Point = _pictureBox.PointToClient(Control.MousePosition)
+        If Not _pictureBox.ClientRectangle.Contains(pt) Then Return False
+        ' The high word of wParam is the signed wheel delta.
+        Dim delta As Integer = (CInt(m.WParam.ToInt64() >> 16 And &HFFFF) << 16) >> 16
+        PictureBox_MouseWheel(_pictureBox, New MouseEventArgs(MouseButtons.None, 0, pt.X, pt.Y, delta))
+        Return True
+    End Function
 
     Private Sub PictureBox_Resize(sender As Object, e As EventArgs) _
         Handles _pictureBox.Resize

@@ -174,7 +174,9 @@ Public Class MediaTests
             Assert.Equal(3500, CInt(f.iGridLyrics.Rows(2).Cells("starttime").Value))
             Assert.True(f.bDirtyFile)
             Assert.StartsWith("*", f.Text)
-            mouse("OnMouseWheel", 5.0, 120)
+            ' A wheel turn over the waveform zooms, though the message goes to the focused control.
+            Cursor.Position = f.picGraph.PointToScreen(New Drawing.Point(100, 20))
+            Assert.True(Application.FilterMessage(Message.Create(f.txtInput.Handle, &H20A, New IntPtr(120 << 16), IntPtr.Zero)))
             Assert.Equal(1.25, renderer.ZoomFactor)
         Finally
             f.Close()

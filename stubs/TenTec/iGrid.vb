@@ -169,13 +169,18 @@ Namespace TenTec.Windows.iGridLib
         Friend Sub New(grid As iGrid)
             _grid = grid
         End Sub
-        ' Height of rows added from now on.
+        ' Height of rows added from now on. Rows already there at the old height take the new one;
+        ' rows fitted to their text keep theirs unless it is lower.
         Public Property Height As Integer
             Get
                 Return _grid.RowTemplate.Height
             End Get
             Set(value As Integer)
+                Dim old As Integer = _grid.RowTemplate.Height
                 _grid.RowTemplate.Height = value
+                For Each r As DataGridViewRow In _grid.BaseRows
+                    If r.Height = old OrElse r.Height < value Then r.Height = value
+                Next
             End Set
         End Property
     End Class
@@ -1098,11 +1103,13 @@ Namespace TenTec.Windows.iGridLib
 
         ' ---- painting: images, ellipsis buttons and row text ----
 
-        ' Mono's grid keeps the font its cell styles had when it was created.
+        ' Mono's grid keeps the font its cell styles had when it was created, and draws no text in a
+        ' header lower than that text.
         Protected Overrides Sub OnFontChanged(e As EventArgs)
             MyBase.OnFontChanged(e)
             DefaultCellStyle.Font = Font
             ColumnHeadersDefaultCellStyle.Font = Font
+            ColumnHeadersHeight = Math.Max(ColumnHeadersHeight, GetPreferredRowHeight(True, True))
         End Sub
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)

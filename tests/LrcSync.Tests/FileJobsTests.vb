@@ -189,6 +189,9 @@ Public Class FileJobsTests
                                          End Sub)
             f.mnuEditPreferences.PerformClick()
             Assert.Equal("DejaVu Sans Mono", f.iGridLyrics.Font.Name)
+            ' The line already loaded and the column header grow to fit the larger font.
+            Dim fits As Integer = f.iGridLyrics.GetPreferredRowHeight(True, True)
+            Assert.True(DirectCast(f.iGridLyrics, DataGridView).Rows(0).Height >= fits AndAlso f.iGridLyrics.Header.Height >= fits)
             WhenShown(Of frmPreviewColor)(Sub(d)
                                               d.button3.Checked = True
                                               d.colorPickBackground.Color = Color.Navy
@@ -202,6 +205,7 @@ Public Class FileJobsTests
             g = NewMain()
             Assert.Equal(RightToLeft.Yes, g.RightToLeft)
             Assert.Equal("DejaVu Sans Mono", g.iGridLyrics.Font.Name)
+            Assert.True(g.iGridLyrics.Header.Height >= fits)
             Assert.Equal(Color.Navy.ToArgb(), g.pnlLyricPreview.BackColor.ToArgb())
             Dim listed As New List(Of Object)
             WhenShown(Of frmExplore)(Sub(d)

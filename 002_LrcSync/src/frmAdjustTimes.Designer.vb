@@ -136,6 +136,7 @@ Partial Class frmAdjustTimes
         Me.Controls.Add(Me.mtbAdjustTime)
         Me.Controls.Add(Me.lblFormat)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.KeyPreview = True
         Me.MaximizeBox = False
         Me.MinimizeBox = False
         Me.Name = "frmAdjustTimes"

@@ -47,6 +47,7 @@ Partial Public Class frmMain
         PrepMediaSpeed()
         ApplyFonts()
         SetPreviewColors()
+        DoReadyMedia()
 
         bAutoSync = chkAutoSync.Checked
         bAutoPreview = chkAutoPreview.Checked

@@ -156,6 +156,7 @@ Partial Class frmPreviewColor
         Me.pnlLight.BackColor = System.Drawing.Color.White
         Me.pnlLight.Controls.Add(lblLightForeground)
         Me.pnlLight.Margin = New System.Windows.Forms.Padding(10, 5, 10, 5)
+        Me.pnlLight.MinimumSize = New System.Drawing.Size(155, 41)
         Me.pnlLight.Name = "pnlLight"
         Me.pnlLight.Size = New System.Drawing.Size(155, 41)
         Me.pnlLight.TabIndex = 5
@@ -166,6 +167,7 @@ Partial Class frmPreviewColor
         Me.pnlDark.BackColor = System.Drawing.Color.Black
         Me.pnlDark.Controls.Add(lblDarkForeground)
         Me.pnlDark.Margin = New System.Windows.Forms.Padding(10, 5, 10, 5)
+        Me.pnlDark.MinimumSize = New System.Drawing.Size(155, 41)
         Me.pnlDark.Name = "pnlDark"
         Me.pnlDark.Size = New System.Drawing.Size(155, 41)
         Me.pnlDark.TabIndex = 6
@@ -176,6 +178,7 @@ Partial Class frmPreviewColor
         Me.pnlCustom.BackColor = System.Drawing.Color.White
         Me.pnlCustom.Controls.Add(Me.lblCustomForeground)
         Me.pnlCustom.Margin = New System.Windows.Forms.Padding(10, 5, 10, 5)
+        Me.pnlCustom.MinimumSize = New System.Drawing.Size(155, 41)
         Me.pnlCustom.Name = "pnlCustom"
         Me.pnlCustom.Size = New System.Drawing.Size(155, 41)
         Me.pnlCustom.TabIndex = 7

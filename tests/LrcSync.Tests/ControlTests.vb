@@ -79,14 +79,18 @@ Public Class ControlTests
         Dim saved As String = If(File.Exists(ini), File.ReadAllText(ini), Nothing)
         Dim navy As Color = Color.FromArgb(30, 60, 120)
         Dim f As frmMain = NewMain()
+        Dim sample As Size
         Try
             WhenShown(Of frmPreviewColor)(
                 Sub(d)
+                    sample = d.pnlDark.Size
                     AnswerCommonDialog(Of ColorDialog)(Sub(c) c.Color = navy)
                     Run(d.colorPickBackground, "OnClick", EventArgs.Empty)
                     d.btOK.PerformClick()
                 End Sub)
             f.cmdPreviewColor.PerformClick()
+            ' The mode samples show at (at least) their designed size.
+            Assert.True(sample.Width >= 155 AndAlso sample.Height >= 41)
             Assert.Equal(navy.ToArgb(), f.pnlLyricPreview.BackColor.ToArgb())
         Finally
             f.Close()

@@ -105,8 +105,9 @@ Public Class EditJobsTests
     End Sub
 
     <Fact>
-    Public Sub AdjustAllTimes_ShiftsTheChosenLines()
+    Public Sub AdjustAllTimes_ShiftsTheChosenLines_EscapeCloses()
         WithLrc(Plain, 1, Sub(f)
+            Dim escaped As Boolean
             WhenShown(Of frmAdjustTimes)(Sub(d)
                                              d.rbSelectedLinesForward.Checked = True
                                              d.mtbAdjustTime.Text = "0001500"
@@ -114,9 +115,13 @@ Public Class EditJobsTests
                                              d.rbAllLines.Checked = True
                                              d.mtbAdjustTime.Text = "0000500"
                                              d.btnShowEarlier.PerformClick()
+                                             ' Escape pressed in the time box closes the dialog.
+                                             Run(d.mtbAdjustTime, "WndProc", Message.Create(d.mtbAdjustTime.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero))
+                                             escaped = Not d.Visible
                                              d.Close()
                                          End Sub)
             f.mnuSyncAdjustTimes.PerformClick()
+            Assert.True(escaped)
             Assert.Equal({500L, 3000L, 4000L}, Times(f))
             Assert.StartsWith("*", f.Text)
         End Sub)

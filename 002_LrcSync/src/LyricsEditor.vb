@@ -82,6 +82,19 @@ Public Class EnhancedLrcReader
 		Dim dicRepeatTimestamps As New Dictionary(Of Integer, List(Of Long))
 		ExtraHeaderLines.Clear()
 		UntimedLines.Clear()
+		' Lines, word timings and tags of an earlier call are dropped, so a reload reads them afresh.
+		LyricsEventCatalog = New SubtitleCatalog
+		WordTimestamps = New Dictionary(Of Integer, List(Of WordTimestamp))
+		_Title = ""
+		_Artist = ""
+		_Album = ""
+		_Author = ""
+		_LrcBy = ""
+		_Creator = ""
+		_Comment = ""
+		_Offset = ""
+		_Length = ""
+		_Version = ""
 
 		Try
 			For Each sTempLine In ReadTextFileLines(_FileInfo.FullName)

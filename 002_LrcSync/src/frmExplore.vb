@@ -477,10 +477,10 @@ Public Class frmExplore
                 lblTopTitle.Text = "Open LRC files"
         End Select
 
-        If Not String.IsNullOrEmpty(sSelectedFolder) Then
-            ' Switching file type re-lists the current folder with the new extension filter.
-            ' Passing True also saves the folder to the recent paths.
-            DoShowBrowseResults(sSelectedFolder, True)
+        If iFolderMode > 1 AndAlso Not String.IsNullOrEmpty(sSelectedFolder) Then
+            ' Switching file type re-lists the folder shown with the new extension filter. Passing
+            ' False keeps the recent folders in their order; the recent files view stays as it is.
+            DoShowBrowseResults(sSelectedFolder, False)
         End If
 
     End Sub

@@ -445,7 +445,7 @@ Partial Public Class frmMain
             .Rows.AddRange(2)
 
             ' Set the default row height
-            .DefaultRow.Height = iGridLines.GetPreferredRowHeight(True, True)
+            .DefaultRow.Height = .GetPreferredRowHeight(True, True)
 
             ' Clear the dummy rows
             .Rows.Clear()

@@ -554,6 +554,10 @@ Partial Public Class frmMain
         row.Cells("TimeMS").Value = CInt(iNewStartMs)
         row.Cells("time").Value = FormatLrcTime(CInt(iNewStartMs))
         row.Cells("FormattedEndTime").Value = FormatLrcTime(CInt(iNewEndMs))
+        ' The duration follows a clamped start or an open end, as in SyncLyricRow.
+        Dim iNewDurationMs As Integer = If(iNewEndMs > iNewStartMs, CInt(iNewEndMs - iNewStartMs), 0)
+        row.Cells("duration").Value = iNewDurationMs
+        row.Cells("FormattedDuration").Value = (iNewDurationMs / 1000).ToString("0.000")
 
         ' Update the backing catalog (also behind the scenes)
         iLineIndex = CInt(row.Cells("Index").Value)        ' 1-based
@@ -659,7 +663,7 @@ Partial Public Class frmMain
                 li.StartTimeMs = st
                 li.EndTimeMs = et
                 ShiftLine(li, deltaMs)
-                ' ShiftLine also moves the end time, so an open end is put back afterwards.
+                ' ShiftLine leaves an open end as it is; it is put back here all the same.
                 If unbounded Then li.EndTimeMs = kept
                 st = li.StartTimeMs
                 et = li.EndTimeMs
@@ -805,7 +809,10 @@ Partial Public Class frmMain
         Dim triggerBelow As Long = li.TriggerBelowMs
         Dim newTrigger As Long = ShiftKeepingBelow(li.TriggerTimeMs, triggerBelow, deltaMs, 0L)
         li.StartTimeMs = ShiftKeepingBelow(li.StartTimeMs, startBelow, deltaMs, 0L)
-        li.EndTimeMs = ShiftKeepingBelow(li.EndTimeMs, endBelow, deltaMs, 0L)
+        ' Ends of 0 and 999999 are open ends and stay as they are, as in AdjustRowTime.
+        If li.EndTimeMs <> 0 AndAlso li.EndTimeMs <> 999999 Then
+            li.EndTimeMs = ShiftKeepingBelow(li.EndTimeMs, endBelow, deltaMs, 0L)
+        End If
         li.TriggerTimeMs = newTrigger
         li.StartBelowMs = startBelow
         li.EndBelowMs = endBelow

@@ -709,7 +709,7 @@ Partial Class frmMain
           'cmdPreviewColor
           '
           Me.cmdPreviewColor.Anchor = CType((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-          Appearance1.Image = "Color.bmp"
+          Appearance1.Image = "Colors.png"
           Appearance1.ImageHAlign = Infragistics.Win.HAlign.Center
           Appearance1.ImageVAlign = Infragistics.Win.VAlign.Middle
           Me.cmdPreviewColor.Appearance = Appearance1

@@ -175,6 +175,17 @@ Public Class lrcFile
         RawLyricsLines = New List(Of String)
         ExtraHeaderLines.Clear()
         UntimedLines.Clear()
+        ' Tags read by an earlier call are dropped, so a reload reads them afresh.
+        _Title = Nothing
+        _Artist = Nothing
+        _Album = Nothing
+        _Author = Nothing
+        _LrcBy = Nothing
+        _Creator = Nothing
+        _Comment = Nothing
+        _Version = Nothing
+        _Offset = Nothing
+        _Length = Nothing
         Dim lines As List(Of String)
         Dim unsortedItems As List(Of SubtitleListitem)
         Dim sortedItems As List(Of SubtitleListitem)

@@ -171,10 +171,15 @@ Public Class lrcTimeline
                     ' "01:23.45" becomes "00:01:23.45", giving key 83.45 seconds, unlike the
                     ' millisecond keys in lrcFile. A stamp TimeSpan cannot parse throws.
                     Dim ThisEventTime As Double = TimeSpan.Parse("00:" & match1.Groups(1).Value).TotalSeconds
-                    Dim ThisEventText As String = match1.Groups(2).ToString
-                    ' A second line with the same time throws ArgumentException, since keys must
-                    ' be unique.
-                    LyricsEvents.Add(ThisEventTime, ThisEventText)
+                    Dim ThisEventText As String = ""
+                    ' Further leading stamps, as in "[00:12.00][01:30.00]text", each add an event with
+                    ' the same text.
+                    Dim MoreEventMs As List(Of Long) = SplitLeadingStamps(match1.Groups(2).ToString, ThisEventText)
+                    ' For a repeated time the first text wins, as in lrcFile.
+                    If Not LyricsEvents.ContainsKey(ThisEventTime) Then LyricsEvents.Add(ThisEventTime, ThisEventText)
+                    For Each lStartMs As Long In MoreEventMs
+                        If Not LyricsEvents.ContainsKey(lStartMs / 1000) Then LyricsEvents.Add(lStartMs / 1000, ThisEventText)
+                    Next
                 End If
 
         End Select

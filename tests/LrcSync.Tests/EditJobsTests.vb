@@ -142,6 +142,8 @@ Public Class EditJobsTests
             Assert.Contains("[00:01.00]one", CStr(Run(f, "GetRawLrcText")))
             Assert.StartsWith("*", f.Text)
         End Sub)
+        ' An open end (0, as a line sharing its time with the next one gets) stays open under the file's offset.
+        WithLrc("[offset:-500]" & vbCrLf & "[00:00.00]one" & vbCrLf & "[00:00.00]two" & vbCrLf, -1, Sub(f) Assert.Equal(0, f.iGridLyrics.Rows(0).Cells("endtime").Value))
     End Sub
 
     <Fact>

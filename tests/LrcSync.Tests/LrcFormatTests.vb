@@ -26,6 +26,12 @@ Public Class LrcFormatTests
         Assert.Equal(23500L, items(2).EndTimeMs)
         Assert.Contains("loose text", f.UntimedLines)
         Assert.Contains("[xx:foo]", f.ExtraHeaderLines)
+        ' Parsing again after the file was edited reads the new tags, not the old ones as extra lines.
+        File.WriteAllText(f.Path, "[ti:New]" & vbCrLf & "[00:01.00]One")
+        f.ParseFile()
+        Assert.Equal("New", f.Title)
+        Assert.Null(f.Artist)
+        Assert.Empty(f.ExtraHeaderLines)
     End Sub
 
     <Fact>

@@ -9,6 +9,7 @@ Public Class MainWindowTests
             Assert.Equal("100%", f.cbMediaSpeed.SelectedItem)
             Assert.Equal(1D, Peek(f, "dMediaPlaybackSpeed"))
             Assert.True(f.iGridLyrics.Cols.KeyExists("text"))
+            Assert.True(f.ImageList20.Images.ContainsKey(CStr(f.cmdPreviewColor.Appearance.Image)))
             Assert.Contains(f.ToolStripMenuItem1.DropDownItems.Cast(Of ToolStripItem)(), Function(i) i.Text = "Search LrcLib.Net")
         Finally
             f.Close()

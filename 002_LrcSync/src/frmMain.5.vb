@@ -650,7 +650,6 @@ Partial Public Class frmMain
             ' End times of 0 or 999999 mean an open end. They are kept as they are rather than
             ' shifted.
             Dim unbounded As Boolean = (et = 0 OrElse et = 999999)
-            Dim kept As Long = et
 
             Dim idx As Integer = CInt(r.Cells("Index").Value) - 1
             If idx >= 0 AndAlso idx < _LyricsCatalog.Items.Count Then
@@ -662,9 +661,8 @@ Partial Public Class frmMain
                 ' be undone.
                 li.StartTimeMs = st
                 li.EndTimeMs = et
+                ' ShiftLine leaves an open end as it is.
                 ShiftLine(li, deltaMs)
-                ' ShiftLine leaves an open end as it is; it is put back here all the same.
-                If unbounded Then li.EndTimeMs = kept
                 st = li.StartTimeMs
                 et = li.EndTimeMs
             Else

@@ -147,8 +147,8 @@ Public Class EnhancedLrcReader
 
 		' Process each text line to extract line-level and word-level timestamps
 		For Each sTempLine In lTextLines
-			Dim sLeadingStamps As String = ""
-			Dim lLineTimestamps = SplitLeadingStamps(sTempLine, sLeadingStamps)
+			Dim sLineText As String = ""
+			Dim lLineTimestamps = SplitLeadingStamps(sTempLine, sLineText)
 
 			If lLineTimestamps.Count = 0 Then
 				' No leading line timestamp — capture as untimed line
@@ -164,10 +164,10 @@ Public Class EnhancedLrcReader
 				End If
 
 				' Extract clean lyric text by removing all <word> timestamp tags
-				Dim sText As String = regexWordTime.Replace(sLeadingStamps, Function(m) m.Groups(2).Value).Trim()
+				Dim sText As String = regexWordTime.Replace(sLineText, Function(m) m.Groups(2).Value).Trim()
 				If String.IsNullOrEmpty(sText) Then
 					' Fallback: strip only <timestamp> tags
-					sText = regexEnhancedDetect.Replace(sLeadingStamps, "").Trim()
+					sText = regexEnhancedDetect.Replace(sLineText, "").Trim()
 				End If
 
 				Dim oItem = New SubtitleListitem()
@@ -179,11 +179,11 @@ Public Class EnhancedLrcReader
 				LyricsEventCatalog.Items.Add(oItem)
 
 				' Check for <word-timestamp> tags after the line timestamp
-				Dim wordMatches = regexWordTime.Matches(sLeadingStamps)
+				Dim wordMatches = regexWordTime.Matches(sLineText)
 				If wordMatches.Count > 0 Then
 					Dim words As New List(Of WordTimestamp)
 					' Words before the first stamp get no timestamp
-					Dim prefix = sLeadingStamps.Substring(0, wordMatches(0).Index).Trim()
+					Dim prefix = sLineText.Substring(0, wordMatches(0).Index).Trim()
 					Dim firstWords = prefix.Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
 					For Each sWord In firstWords
 						words.Add(New WordTimestamp(sWord, 0))

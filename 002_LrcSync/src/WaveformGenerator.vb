@@ -455,13 +455,13 @@ Public Class WaveformGenerator
 
             ' Bytes per sample, not per frame. Samples are read as Int16, so 8-bit audio is
             ' rejected.
-            Dim blockAlign As Integer = bitsPerSample \ 8
-            If blockAlign < 2 OrElse channels < 1 Then
+            Dim bytesPerSample As Integer = bitsPerSample \ 8
+            If bytesPerSample < 2 OrElse channels < 1 Then
                 Throw New Exception("WAV format not supported (" & bitsPerSample.ToString() & " bits).")
             End If
             ' Example: 160,000 data bytes, mono, 16-bit gives 80,000 frames, which at 8000 Hz is
             ' 10 s.
-            Dim totalFrames As Long = dataLength \ (blockAlign * channels)
+            Dim totalFrames As Long = dataLength \ (bytesPerSample * channels)
             durationSeconds = totalFrames / sampleRate
 
             fs.Position = dataStart
@@ -471,10 +471,10 @@ Public Class WaveformGenerator
             Dim result(0 To wfLength - 1) As Single
             Dim globalSampleMax As Single = 0.0F
             ' For mono 16-bit: 40 samples × 2 bytes = 80 bytes per peak.
-            Dim bytesPerChunk As Integer = samplesPerPeak * blockAlign
+            Dim bytesPerChunk As Integer = samplesPerPeak * bytesPerSample
             Dim chunkBuf(0 To bytesPerChunk - 1) As Byte
             Dim remainingBytes As Long = dataLength
-            For value As Integer = 0 To wfLength - 1
+            For i As Integer = 0 To wfLength - 1
                 ' Read next chunk, tracking actual bytes read so the final
                 ' short (partial) chunk doesn't pollute peaks with stale data.
                 Dim toRead As Integer = CInt(Math.Min(CLng(bytesPerChunk), remainingBytes))
@@ -483,16 +483,16 @@ Public Class WaveformGenerator
                 Dim localSampleMax As Integer = 0
                 ' Stopping at actualRead - 2 keeps two bytes available for ToInt16, and a lone
                 ' trailing byte is ignored.
-                For sIdx As Integer = 0 To actualRead - 2 Step blockAlign
+                For sIdx As Integer = 0 To actualRead - 2 Step bytesPerSample
                     Dim sample As Integer = BitConverter.ToInt16(chunkBuf, sIdx)
                     ' The sample is widened to Integer first, so -32768 gives 32768 without
                     ' overflow.
                     Dim sampleAbs As Integer = Math.Abs(sample)
                     If sampleAbs > localSampleMax Then localSampleMax = sampleAbs
                 Next
-                result(value) = localSampleMax
-                If result(value) > globalSampleMax Then
-                    globalSampleMax = result(value)
+                result(i) = localSampleMax
+                If result(i) > globalSampleMax Then
+                    globalSampleMax = result(i)
                 End If
                 ' Peaks after a short read stay 0.
                 If actualRead < toRead Then
@@ -503,8 +503,8 @@ Public Class WaveformGenerator
             ' Scales every peak to 0..1 relative to the loudest one. A silent track stays all
             ' zeros and is never divided by zero.
             If globalSampleMax > 0.0F Then
-                For value As Integer = 0 To result.Length - 1
-                    result(value) /= globalSampleMax
+                For i As Integer = 0 To result.Length - 1
+                    result(i) /= globalSampleMax
                 Next
             End If
             Return result

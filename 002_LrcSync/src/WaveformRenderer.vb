@@ -105,14 +105,14 @@ Public Class WaveformRenderer
         _currentPositionMs = positionMs
         Dim timeSec As Double = positionMs / 1000.0
         Dim visibleSec As Double = VisibleSeconds
-        Dim rightEdge As Double = timeSec - _viewStartSeconds
+        Dim cursorOffsetSec As Double = timeSec - _viewStartSeconds
         ' Auto-follow. Once the cursor passes 70% of the screen, the view jumps so the cursor
         ' sits at 30%. For example, with a 10 s window starting at 0 and a position of 7.5 s,
         ' the view start becomes 4.5 s.
-        If rightEdge > visibleSec * 0.7 Then
+        If cursorOffsetSec > visibleSec * 0.7 Then
             _viewStartSeconds = timeSec - visibleSec * 0.3
             ClampViewStart()
-        ElseIf rightEdge < 0 Then
+        ElseIf cursorOffsetSec < 0 Then
             ' A position left of the view is handled the same way, but it is only floored at 0
             ' and not passed through ClampViewStart.
             _viewStartSeconds = Math.Max(0, timeSec - visibleSec * 0.3)

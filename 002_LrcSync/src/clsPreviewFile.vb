@@ -7,16 +7,16 @@ Public Class clsPreviewFile
     Private _AudioFound As Boolean = False
 
     Sub New(target As String)
-        Dim vLrt = target.ToLower
+        Dim vLower = target.ToLower
         ' The lowercase copy makes the extension match case-insensitive, so ".MP3" is accepted.
-        If vLrt.EndsWith(".mp3") OrElse vLrt.EndsWith(".m4a") OrElse vLrt.EndsWith(".flac") Then
+        If vLower.EndsWith(".mp3") OrElse vLower.EndsWith(".m4a") OrElse vLower.EndsWith(".flac") Then
             _AudioFullPath = target
             _LyricsFullPath = ChangeExt(target, "lrc")
 
             _AudioFound = CheckFile(_AudioFullPath)
             _LyricsFound = CheckFile(_LyricsFullPath)
 
-        ElseIf vLrt.EndsWith(".lrc") Then
+        ElseIf vLower.EndsWith(".lrc") Then
             _LyricsFullPath = target
 
             ' The first existing audio file in this order wins. If none exists, AudioPath keeps

@@ -270,12 +270,12 @@ Partial Public Class frmMain
             End If
         End If
 
-        Dim oSList As New SubtitleListitem()
-        oSList._Index = iCount + 1
-        oSList.StartTimeMs = timeMark
-        oSList._Text = sText
+        Dim oNewItem As New SubtitleListitem()
+        oNewItem._Index = iCount + 1
+        oNewItem.StartTimeMs = timeMark
+        oNewItem._Text = sText
 
-        _LyricsCatalog.Items.Add(oSList)
+        _LyricsCatalog.Items.Add(oNewItem)
 
         ' Only an out-of-order mark triggers the sort. The sort rebuilds the catalog, grid and
         ' word keys and renumbers Index, replacing the iCount + 1 set above.
@@ -460,10 +460,10 @@ Partial Public Class frmMain
                 UnsetPauseTrigger()
 
                 ' Mute is forced during the seek and then set back to its previous state.
-                Dim bDemute As Boolean = myPlayer.Mute
+                Dim bWasMuted As Boolean = myPlayer.Mute
                 myPlayer.Mute = True
                 myPlayer.Position.FromBegin = TimeSpan.FromMilliseconds(startMs)
-                myPlayer.Mute = bDemute
+                myPlayer.Mute = bWasMuted
 
                 iMediaCurrentMs = startMs
                 txtPosition.Tag = startMs
@@ -669,8 +669,8 @@ Partial Public Class frmMain
             ' Export reconstructed LRC text grid-first, word-enriched
             Dim sLrc As String = GetRawLrcText()
             Try
-                WriteFileSafely(sSelectedTarget, Sub(fh)
-                                                     File.WriteAllText(fh, sLrc)
+                WriteFileSafely(sSelectedTarget, Sub(sTemp)
+                                                     File.WriteAllText(sTemp, sLrc)
                                                  End Sub)
             Catch ex As Exception
                 ' On failure the dirty flag stays set and the caption is unchanged, so the unsaved

@@ -64,7 +64,7 @@ Partial Public Class frmMain
             .MetaAuthor = myTimeline.Author
             .MetaCreator = myTimeline.Creator
             .MetaLength = myTimeline.Length
-            .MetaEditor = myTimeline.LrcBy
+            .MetaLrcBy = myTimeline.LrcBy
             .MetaOffset = myTimeline.Offset
             .MetaComment = myTimeline.Comment
             .MetaVersion = myTimeline.Version
@@ -82,7 +82,7 @@ Partial Public Class frmMain
             myTimeline.Author = _MForm.MetaAuthor
             myTimeline.Creator = _MForm.MetaCreator
             myTimeline.Length = _MForm.MetaLength
-            myTimeline.LrcBy = _MForm.MetaEditor
+            myTimeline.LrcBy = _MForm.MetaLrcBy
             myTimeline.Offset = _MForm.MetaOffset
             myTimeline.Comment = _MForm.MetaComment
             myTimeline.Version = _MForm.MetaVersion
@@ -136,21 +136,21 @@ Partial Public Class frmMain
         Dim sPath As String = Path.GetDirectoryName(sSelectedTarget)
         Dim sFile As String = Path.GetFileNameWithoutExtension(sSelectedTarget)
 
-        Dim sMP3Name As String = ""
+        Dim sMediaName As String = ""
         'find the first mp3
-        sMP3Name = ""
+        sMediaName = ""
         ' The search order is mp3, m4a, then flac. Only a file with the same base name in the
         ' lyric file's folder is found. With no match, the media target is cleared.
         For Each sExt As String In New String() {".mp3", ".m4a", ".flac"}
             Dim sSearch As String = Path.Combine(sPath, sFile & sExt)
             If File.Exists(sSearch) Then
-                sMP3Name = sSearch
+                sMediaName = sSearch
                 Exit For
             End If
         Next
 
-        If sMP3Name <> "" Then
-            sSelectedMediaTarget = sMP3Name
+        If sMediaName <> "" Then
+            sSelectedMediaTarget = sMediaName
         Else
             sSelectedMediaTarget = ""
         End If

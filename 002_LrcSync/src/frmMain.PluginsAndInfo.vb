@@ -33,7 +33,7 @@ Partial Public Class frmMain
         Dim words As List(Of WordTimestamp) = _WordTimestamps(lineIndex)
         Dim initText As String = ""
         For i As Integer = 0 To words.Count - 1
-            initText &= PreviewText(words(i).Word)
+            initText &= HtmlEscape(words(i).Word)
             ' A space is added between words unless the word already ends with one. No space
             ' follows the last word.
             If i < words.Count - 1 AndAlso Not words(i).Word.EndsWith(" ") Then initText &= " "
@@ -47,9 +47,9 @@ Partial Public Class frmMain
             Dim stateHtml As String = ""
             For j As Integer = 0 To words.Count - 1
                 If j <= wordIdx Then
-                    stateHtml &= String.Format("<span style=""color:{0};"">{1}</span>", previewSpanColor, PreviewText(words(j).Word))
+                    stateHtml &= String.Format("<span style=""color:{0};"">{1}</span>", previewSpanColor, HtmlEscape(words(j).Word))
                 Else
-                    stateHtml &= PreviewText(words(j).Word)
+                    stateHtml &= HtmlEscape(words(j).Word)
                 End If
                 If j < words.Count - 1 AndAlso Not words(j).Word.EndsWith(" ") Then stateHtml &= " "
             Next
@@ -90,14 +90,14 @@ Partial Public Class frmMain
     ' Reflect Author (Lyrics/Instrumental) and Format (LRC/eLRC) on tab 0
     Private Sub UpdateLyricsTabText()
         If ultraTabs4 Is Nothing OrElse ultraTabs4.Tabs.Count = 0 Then Return
-        Dim tabKey As String = "Lyrics"
+        Dim tabLabel As String = "Lyrics"
         ' A case-insensitive "Instrumental" author changes the label, for example to "Instrumental
         ' - eLRC".
         If String.Equals(myTimeline.Author, "Instrumental", StringComparison.OrdinalIgnoreCase) Then
-            tabKey = "Instrumental"
+            tabLabel = "Instrumental"
         End If
         Dim fmt As String = If(_IsEnhancedMode, "eLRC", "LRC")
-        ultraTabs4.Tabs(0).Text = $"{tabKey} - {fmt}"
+        ultraTabs4.Tabs(0).Text = $"{tabLabel} - {fmt}"
     End Sub
 
     Private Sub UpdatePropertiesView()

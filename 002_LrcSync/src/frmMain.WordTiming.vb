@@ -24,13 +24,13 @@ Partial Public Class frmMain
         Next
         Dim wordTimes As New List(Of WordTimestamp)
         If _WordTimestamps IsNot Nothing Then
-            For Each time In _WordTimestamps
-                wordTimes.AddRange(time.Value)
+            For Each kvp In _WordTimestamps
+                wordTimes.AddRange(kvp.Value)
             Next
         End If
-        ' These values are read before the shift below, and mapWords(i) belongs to wordTimes(i);
+        ' These values are read before the shift below, and savedWordTimes(i) belongs to wordTimes(i);
         ' the restore writes back into the same word objects collected above.
-        Dim mapWords As List(Of Long()) = wordTimes.Select(Function(wt) New Long() {wt.StartTimeMs, wt.EndTimeMs, wt.StartBelowMs, wt.EndBelowMs}).ToList()
+        Dim savedWordTimes As List(Of Long()) = wordTimes.Select(Function(wt) New Long() {wt.StartTimeMs, wt.EndTimeMs, wt.StartBelowMs, wt.EndBelowMs}).ToList()
         ShiftLineTimes(offsetMs)
         ShiftWordTimes(offsetMs)
         Try
@@ -47,10 +47,10 @@ Partial Public Class frmMain
                 _LyricsCatalog.Items(i).TriggerBelowMs = lineTimes(i)(5)
             Next
             For i As Integer = 0 To wordTimes.Count - 1
-                wordTimes(i).StartTimeMs = mapWords(i)(0)
-                wordTimes(i).EndTimeMs = mapWords(i)(1)
-                wordTimes(i).StartBelowMs = mapWords(i)(2)
-                wordTimes(i).EndBelowMs = mapWords(i)(3)
+                wordTimes(i).StartTimeMs = savedWordTimes(i)(0)
+                wordTimes(i).EndTimeMs = savedWordTimes(i)(1)
+                wordTimes(i).StartBelowMs = savedWordTimes(i)(2)
+                wordTimes(i).EndBelowMs = savedWordTimes(i)(3)
             Next
         End Try
     End Function
@@ -505,19 +505,19 @@ Partial Public Class frmMain
                 bDirtyFile = True
                 Me.Text = MyCaption()
                 ' Get line start/end times from main grid (for full refresh)
-                Dim lr As Integer = 0
-                Dim er As Integer = 0
+                Dim lineStart As Integer = 0
+                Dim lineEnd As Integer = 0
                 For Each row As TenTec.Windows.iGridLib.iGRow In iGridLyrics.Rows
                     If CInt(row.Cells("Index").Value) - 1 = lineIndex Then
-                        lr = CInt(row.Cells("starttime").Value)
-                        er = CInt(row.Cells("endtime").Value)
+                        lineStart = CInt(row.Cells("starttime").Value)
+                        lineEnd = CInt(row.Cells("endtime").Value)
                         Exit For
                     End If
                 Next
                 ' The line text is rebuilt before the grid is repopulated, so both show the new
                 ' word list.
                 UpdateLyricsLineTextFromWords(lineIndex)
-                PopulateWordGrid(lineIndex, lr, er)
+                PopulateWordGrid(lineIndex, lineStart, lineEnd)
             End If
         End If
     End Sub
@@ -542,18 +542,18 @@ Partial Public Class frmMain
                         bDirtyFile = True
                         Me.Text = MyCaption()
                         ' Get line start/end times from main grid (for full refresh)
-                        Dim lr As Integer = 0
-                        Dim er As Integer = 0
+                        Dim lineStart As Integer = 0
+                        Dim lineEnd As Integer = 0
                         For Each row As TenTec.Windows.iGridLib.iGRow In iGridLyrics.Rows
                             If CInt(row.Cells("Index").Value) - 1 = lineIndex Then
-                                lr = CInt(row.Cells("starttime").Value)
-                                er = CInt(row.Cells("endtime").Value)
+                                lineStart = CInt(row.Cells("starttime").Value)
+                                lineEnd = CInt(row.Cells("endtime").Value)
                                 Exit For
                             End If
                         Next
                         ' Deleting every word leaves an empty list, which empties the line text.
                         UpdateLyricsLineTextFromWords(lineIndex)
-                        PopulateWordGrid(lineIndex, lr, er)
+                        PopulateWordGrid(lineIndex, lineStart, lineEnd)
                     End If
                 End If
             End If
@@ -644,7 +644,7 @@ Partial Public Class frmMain
         End If
     End Function
 
-    Private Shared Function PreviewText(word As String) As String
+    Private Shared Function HtmlEscape(word As String) As String
         ' "&" must be escaped first, or the "&" in "&lt;" and "&gt;" would be escaped again.
         ' Example: "R&B <live>" becomes "R&amp;B &lt;live&gt;".
         Return word.Replace("&", "&amp;").Replace("<", "&lt;").Replace(">", "&gt;")

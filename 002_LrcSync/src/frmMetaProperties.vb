@@ -136,7 +136,7 @@ Public Class frmMetaProperties
         End Set
     End Property
 
-    Public Property MetaEditor As String
+    Public Property MetaLrcBy As String
         Get
             Return Me.iGridMeta.Rows(5).Cells("Value").Text
         End Get

@@ -47,10 +47,10 @@ Public Class frmNew
     Private Sub UpdateTxtControls()
         ' Switching cards raises CheckedChanged on both buttons. Reading the current state makes
         ' the second call harmless.
-        Dim enabeld = rbLrcFromTxt.Checked
-        lblTxtPath.Enabled = enabeld
-        txtTxtPath.Enabled = enabeld
-        btnBrowseTxt.Enabled = enabeld
+        Dim enabled = rbLrcFromTxt.Checked
+        lblTxtPath.Enabled = enabled
+        txtTxtPath.Enabled = enabled
+        btnBrowseTxt.Enabled = enabled
     End Sub
 
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click

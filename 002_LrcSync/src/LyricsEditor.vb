@@ -32,7 +32,7 @@ Public Class EnhancedLrcReader
 	''' each match pairs one stamp with the words it times.
 	''' </summary>
 	Private Shared ReadOnly regexWordTime As New Regex("<(\d+:\d+(?:[.:]\d*)?)>((?:(?!<(\d+:\d+(?:[.:]\d*)?)>).)*)", RegexOptions.Compiled)
-	Private Shared ReadOnly regexEnhancedDetect As New Regex("<(\d+:\d+(?:[.:]\d*)?)>", RegexOptions.Compiled)
+	Private Shared ReadOnly regexEnhancedDetect As New Regex(WordStampPattern, RegexOptions.Compiled)
 	''' <summary>
 	''' Only letters and # are allowed before the colon, so timed lines such as [00:12.34] never
 	''' match and stay lyric lines.

@@ -63,7 +63,7 @@ Public Class PositionSlider
 			' TrackBar values are Integer, so the length is capped at Integer.MaxValue
 			' milliseconds with a minimum of 1, and the position is clamped to 0..maxVal.
 			Dim maxVal As Integer = CType(Math.Max(1, Math.Min(lengthMs, Integer.MaxValue)), Integer)
-			Dim val As Integer = CType(Math.Max(0, Math.Min(positionMs, CType(maxVal, Double))), Integer)
+			Dim val As Integer = CType(Math.Max(0, Math.Min(positionMs, maxVal)), Integer)
 			' Bar_Scroll checks this flag, so changes made here are never sent back to the player
 			' as a seek.
 			_updating = True

@@ -329,15 +329,14 @@ Public Class WaveformGenerator
                                                        End Sub
                     proc.BeginErrorReadLine()
 
-                    ' Poll every PEAKS_PER_SECOND ms; give up once ffmpeg has run
+                    ' Poll every 200 ms; give up once ffmpeg has run
                     ' for FFMPEG_TIMEOUT_MS without progress (temp wav not growing)
                     Dim msSinceProgress As Integer = 0
                     Dim lastWavLength As Long = -1
-                    ' PEAKS_PER_SECOND doubles as the poll interval in milliseconds (200 ms). The
-                    ' timeout counts time without output growth, so a long file that keeps writing
-                    ' never times out.
-                    Do While Not proc.WaitForExit(PEAKS_PER_SECOND)
-                        msSinceProgress += PEAKS_PER_SECOND
+                    ' The timeout counts time without output growth, so a long file that keeps
+                    ' writing never times out.
+                    Do While Not proc.WaitForExit(200)
+                        msSinceProgress += 200
                         Try
                             ' The file may not exist yet in the first polls, and then the read
                             ' error is ignored.

@@ -381,9 +381,7 @@ Public Class WaveformRenderer
                               visibleSec As Double, secondsPerPixel As Double)
         Dim step_sec As Double
         If visibleSec <= 2 Then
-            ' These two branches reuse the constants as plain numbers, 0.25 s and 10 s.
-            ' Changing ZOOM_MIN or BASE_SECONDS_PER_SCREEN also changes tick spacing.
-            step_sec = ZOOM_MIN
+            step_sec = 0.25
         ElseIf visibleSec <= 5 Then
             step_sec = 0.5
         ElseIf visibleSec <= 15 Then
@@ -391,7 +389,7 @@ Public Class WaveformRenderer
         ElseIf visibleSec <= 60 Then
             step_sec = 5
         Else
-            step_sec = BASE_SECONDS_PER_SCREEN
+            step_sec = 10
         End If
 
         ' Rounds up to the first multiple of the step inside the view. For example, a view

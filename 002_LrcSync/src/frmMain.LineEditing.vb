@@ -57,11 +57,11 @@ Partial Public Class frmMain
         If iMediaCurrentMs > 0 Then
             start = CInt(iMediaCurrentMs)
             lineDuration = 2000
-            endt = CInt(start + lineDuration)
+            endt = start + lineDuration
         Else
             start = 500      ' ms
             lineDuration = 3000
-            endt = CInt(start + lineDuration)
+            endt = start + lineDuration
         End If
 
         ' Add a row to the appropriate spot
@@ -539,7 +539,7 @@ Partial Public Class frmMain
         iNewStartMs = iNewStartMs + adjustMs
         ' Ends of 0 and 999999 are open ends and don't move. Any other end moves with the start.
         ' For example, 1000–3000 adjusted by -1500 becomes 0–1500.
-        If iOldEndMs <> 0 AndAlso iOldEndMs <> 999999 Then
+        If iOldEndMs <> 0 AndAlso iOldEndMs <> UnknownEndMs Then
             ' end time shifts by the same amount the start time does (ignoring 0 & max)
             iNewEndMs = iNewEndMs + adjustMs
         End If
@@ -595,7 +595,6 @@ Partial Public Class frmMain
             ' Show the dialog; apply the new offset only if OK was clicked.
             If (dlg.ShowDialog(Me) = DialogResult.OK) Then
 
-                Dim oldms As Long = OldOffsetMs
                 Dim newms As Long = dlg.NewOffsetMs
 
                 ' Store the new offset in the meta data (writer decides whether to use it)
@@ -613,7 +612,7 @@ Partial Public Class frmMain
                     Dim delta As Long = _ShownOffsetMs - newms
                     If delta <> 0 Then
                         ApplyOffsetDelta(delta)
-                        AddHistory("Offset changed from " + oldms.ToString + " to " + newms.ToString + " ms (display adjusted)")
+                        AddHistory("Offset changed from " + OldOffsetMs.ToString + " to " + newms.ToString + " ms (display adjusted)")
                     End If
                     _ShownOffsetMs = newms
                 ElseIf iOptionOffset = 1 Then
@@ -649,7 +648,7 @@ Partial Public Class frmMain
             Dim et As Long = CLng(r.Cells("endtime").Value)
             ' End times of 0 or 999999 mean an open end. They are kept as they are rather than
             ' shifted.
-            Dim unbounded As Boolean = (et = 0 OrElse et = 999999)
+            Dim unbounded As Boolean = (et = 0 OrElse et = UnknownEndMs)
 
             Dim idx As Integer = CInt(r.Cells("Index").Value) - 1
             If idx >= 0 AndAlso idx < _LyricsCatalog.Items.Count Then
@@ -808,7 +807,7 @@ Partial Public Class frmMain
         Dim newTrigger As Long = ShiftKeepingBelow(li.TriggerTimeMs, triggerBelow, deltaMs, 0L)
         li.StartTimeMs = ShiftKeepingBelow(li.StartTimeMs, startBelow, deltaMs, 0L)
         ' Ends of 0 and 999999 are open ends and stay as they are, as in AdjustRowTime.
-        If li.EndTimeMs <> 0 AndAlso li.EndTimeMs <> 999999 Then
+        If li.EndTimeMs <> 0 AndAlso li.EndTimeMs <> UnknownEndMs Then
             li.EndTimeMs = ShiftKeepingBelow(li.EndTimeMs, endBelow, deltaMs, 0L)
         End If
         li.TriggerTimeMs = newTrigger

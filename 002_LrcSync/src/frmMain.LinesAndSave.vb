@@ -77,7 +77,7 @@ Partial Public Class frmMain
                 oNewWordTimestamps(i) = oSorted(i).Item2
             End If
             ' Enforce minimum 3-second duration for rows that would otherwise be 0 length
-            If oItem.EndTimeMs - oItem.StartTimeMs <= 0 OrElse oItem.EndTimeMs = 999999 Then
+            If oItem.EndTimeMs - oItem.StartTimeMs <= 0 OrElse oItem.EndTimeMs = UnknownEndMs Then
                 oItem.EndTimeMs = oItem.StartTimeMs + 3 * 1000
             End If
             _LyricsCatalog.Items.Add(oItem)
@@ -197,7 +197,7 @@ Partial Public Class frmMain
 
             ' An end that is missing, not after the start, or 999999 falls back to the next row's
             ' start time.
-            If iEndMarker <= iStartMarker OrElse iEndMarker = 999999 Then
+            If iEndMarker <= iStartMarker OrElse iEndMarker = UnknownEndMs Then
                 If oRow.Index + 1 < iGridLyrics.Rows.Count Then
                     iEndMarker = CLng(If(iGridLyrics.Rows(oRow.Index + 1).Cells("starttime").Value, 0))
                 End If
@@ -206,7 +206,7 @@ Partial Public Class frmMain
             ' The pause mark sits 100 ms before the line ends. For example, an end of 15000 pauses
             ' at 14900. If the end is still unknown (the last row with no end), no pause mark is
             ' set.
-            iPauseMark = If(iEndMarker > iStartMarker AndAlso iEndMarker <> 999999, iEndMarker - 100, NoPauseMark)
+            iPauseMark = If(iEndMarker > iStartMarker AndAlso iEndMarker <> UnknownEndMs, iEndMarker - 100, NoPauseMark)
         End If
 
         ' Sync waveform after any text/time modification
@@ -230,8 +230,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub InsertLyricRow(timeMark As Integer, sText As String)
-        Dim iCount As Integer = 0
-        iCount = iGridLyrics.Rows.Count
+        Dim iCount As Integer = iGridLyrics.Rows.Count
 
         ' A new mark may be appended when it is at or after the last row's start. An earlier mark
         ' is added at the end and then sorted into place.
@@ -306,7 +305,7 @@ Partial Public Class frmMain
             Dim idx As Integer = CInt(oGridRow.Cells("Index").Value)
             ' An open-ended line is drawn 2 seconds wide on the waveform. For example, a start of
             ' 40000 is drawn to 42000.
-            If lEnd <= 0 OrElse lEnd = 999999 Then lEnd = lStart + 2000
+            If lEnd <= 0 OrElse lEnd = UnknownEndMs Then lEnd = lStart + 2000
             oEntries.Add(New WaveformLyricEntry() With {.Index = idx, .StartTimeMs = lStart, .EndTimeMs = lEnd, .Text = sText})
         Next
         _waveformRenderer.UpdateLyrics(oEntries)
@@ -547,13 +546,9 @@ Partial Public Class frmMain
         Dim frm As New frmPreviewColor
         frm._colorMode = iPreviewColorMode
         frm._ForegroundColor = sPreviewColorCustomForeground
-
-        Dim oForeColor As Color = ColorFromSetting(sPreviewColorCustomForeground)
-        frm.colorPickForeground.Color = oForeColor
+        frm.colorPickForeground.Color = ColorFromSetting(sPreviewColorCustomForeground)
         frm._BackgroundColor = sPreviewColorCustomBackground
-
-        Dim oBackColor As Color = ColorFromSetting(sPreviewColorCustomBackground)
-        frm.colorPickBackground.Color = oBackColor
+        frm.colorPickBackground.Color = ColorFromSetting(sPreviewColorCustomBackground)
         frm._WordColorLight = sPreviewColorLightWord
         frm.UltraColorPicker5.Color = ColorFromSetting(sPreviewColorLightWord)
         frm._WordColorDark = sPreviewColorDarkWord
@@ -638,7 +633,7 @@ Partial Public Class frmMain
             ' Only write Creator/Version when Editor is selected in preferences
             If iOptionEditor = 0 Then
                 myTimeline.Creator = "LrcSync"
-                Dim sVersionNum As String = Application.ProductVersion.ToString
+                Dim sVersionNum As String = Application.ProductVersion
                 If sVersionNum.Length > 2 Then
                     sVersionNum = sVersionNum.Remove(sVersionNum.Length - 2)
                 End If

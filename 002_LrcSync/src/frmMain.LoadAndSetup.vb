@@ -602,8 +602,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Function CleanText(ByVal input As String) As String
         ' Strip extra Linefeeds/tab/spaces from input string
-        input = input.Trim
-        Return input
+        Return input.Trim
     End Function
 
     Private Sub btClearScratchpad_Click(sender As System.Object, e As System.EventArgs)

@@ -137,8 +137,6 @@ Partial Public Class frmMain
         Dim sFile As String = Path.GetFileNameWithoutExtension(sSelectedTarget)
 
         Dim sMediaName As String = ""
-        'find the first mp3
-        sMediaName = ""
         ' The search order is mp3, m4a, then flac. Only a file with the same base name in the
         ' lyric file's folder is found. With no match, the media target is cleared.
         For Each sExt As String In New String() {".mp3", ".m4a", ".flac"}
@@ -547,7 +545,6 @@ Partial Public Class frmMain
         Dim _IsHot As Boolean = False
         Dim _HotIdx As Integer = -1
         If _HotLine > -1 Then ApplyRowStyle(_HotLine, False)
-        _HotIdx = -1
         ' Position 0 never selects a line; this covers both stopped and just-restarted states.
         If iMediaCurrentMs = 0 Then Return _HotIdx
         For Each _SubTitle As SubtitleListitem In _LyricsCatalog.Items

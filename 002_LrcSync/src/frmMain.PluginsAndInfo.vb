@@ -229,7 +229,6 @@ Partial Public Class frmMain
                 Exit For
             End If
         Next
-        Dim modulesLoaded As Integer = 0
         Dim plugins As New List(Of ILrcSearchPlugin)()
         ' Assemblies are de-duplicated by full name, ignoring case. A second copy under another
         ' file name is skipped.
@@ -277,7 +276,6 @@ Partial Public Class frmMain
             ' Advancing the index keeps the sorted order when items are inserted above the
             ' separator.
             insertIdx += 1
-            modulesLoaded += 1
         Next
     End Sub
 

@@ -227,14 +227,11 @@ Partial Public Class frmMain
                         ' these are skipped, so "a  b" gives two words.
                         Dim words() As String = lineText.Split(" "c)
                         Dim wordTimestamps As New List(Of WordTimestamp)
-                        Dim wordCount As Integer = 0
                         For j As Integer = 0 To words.Length - 1
                             If Not String.IsNullOrEmpty(words(j).Trim()) Then
-                                wordCount += 1
                                 ' New words get zero times, which show as blank start and end
                                 ' cells.
-                                Dim lrcTime As New WordTimestamp(words(j).Trim(), 0, 0)
-                                wordTimestamps.Add(lrcTime)
+                                wordTimestamps.Add(New WordTimestamp(words(j).Trim(), 0, 0))
                             End If
                         Next
                         For i As Integer = 0 To wordTimestamps.Count - 1

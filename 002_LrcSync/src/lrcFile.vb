@@ -186,7 +186,6 @@ Public Class lrcFile
         _Version = Nothing
         _Offset = Nothing
         _Length = Nothing
-        Dim lines As List(Of String)
         Dim unsortedItems As List(Of SubtitleListitem)
         Dim sortedItems As List(Of SubtitleListitem)
         Try

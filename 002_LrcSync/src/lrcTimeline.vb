@@ -167,7 +167,6 @@ Public Class lrcTimeline
                 Dim match1 As Match
                 match1 = regValue1.Match(line)
                 If match1.Success Then
-                    Dim StartTimeString As String = match1.Groups(1).ToString
                     ' "01:23.45" becomes "00:01:23.45", giving key 83.45 seconds, unlike the
                     ' millisecond keys in lrcFile. A stamp TimeSpan cannot parse throws.
                     Dim ThisEventTime As Double = TimeSpan.Parse("00:" & match1.Groups(1).Value).TotalSeconds

@@ -41,11 +41,9 @@ Module modCommon
     Public Sub CreateConfigDirectory()
         sConfigPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData)
         If sConfigPath = "" Then sConfigPath = "C:\"
-        Dim sTemp As String = "LrcSync"
-        sConfigPath = Path.Combine(sConfigPath, sTemp)
+        sConfigPath = Path.Combine(sConfigPath, "LrcSync")
         CheckMakePath(sConfigPath)
-        sTemp = "xml"
-        sConfigPath = Path.Combine(sConfigPath, sTemp)
+        sConfigPath = Path.Combine(sConfigPath, "xml")
         CheckMakePath(sConfigPath)
     End Sub
     Private Sub CheckMakePath(path As String)
@@ -575,11 +573,10 @@ Module modCommon
     End Sub
 
     Public Sub OpenLink(sTargetPath As String)
-        Dim targetPath As String = sTargetPath
-        If String.IsNullOrEmpty(targetPath) Then Exit Sub
+        If String.IsNullOrEmpty(sTargetPath) Then Exit Sub
         ' Launching on a pool thread keeps a slow shell start from blocking the UI. The error box
         ' is therefore shown from that thread.
-        Task.Run(Sub() DoShell(targetPath))
+        Task.Run(Sub() DoShell(sTargetPath))
     End Sub
     Private Sub DoShell(targetPath As String)
         Try

@@ -182,7 +182,8 @@ Public Class WaveformRenderer
         Dim rawX As Double = (timeSec - _viewStartSeconds) / secondsPerPixel
 
         If Double.IsNaN(rawX) Then
-            '时间无法换算成停止坐标时，防止与直接强制转换整数时产生溢出
+            ' A time that gives no pixel coordinate returns 0, as converting it straight to Integer
+            ' would overflow.
             Return 0
         End If
 

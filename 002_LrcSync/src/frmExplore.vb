@@ -899,7 +899,7 @@ Public Class frmExplore
     Private Sub ShowPreviewLyrics(ByVal pathName As String)
         ' shows the preview in two views:
         ' Info column
-        ' lyric preview with time stamp(timingpreviewtext)
+        ' lyric preview with time stamp (txtLrcPreview)
         Dim sPreviewMeta As New System.Text.StringBuilder()
         Dim sPreviewLyric As New System.Text.StringBuilder()
 

@@ -7,28 +7,6 @@ Imports TenTec.Windows.iGridLib
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    ' Variable to indicate there are unsaved changes
-
-    ' The file that was double-clicked in explorer, or selected
-    ' for a folder, or created from scratch.  Full path.
-
-    ' The file (basic filename) that contains the subtitle info.  Full path.
-    ' Probably identical to sSelectedTarget if that was the suby; different if a media file.
-
-    ' The current time set by the media window, in milliseconds
-
-    ' The subtitle from sSelectedFile; consists of a series of SubtitleListitem
-
-    ' The index of the line currently previewed in a Structured LRC, or -1 if no line is shown
-
-    ' The timeline of lyrics.
-
-    ' Word-level timestamps (Enhanced LRC) keyed by lyric line index (zero-based).
-
-    ' Metadata lines that come before the first timestamp (e.g. Enhanced LRC headers [re:] / [ve:])
-
-    ' True when the currently open file is a Structured LRC.
-
 #Region "Lyrics"
 
     ' ------------------------------------------------------------------------------
@@ -144,7 +122,7 @@ Partial Public Class frmMain
 
         If iGridLyrics.Rows.Count < 1 Then Exit Sub
 
-        ' Make suret hat something is actually selected
+        ' Make sure that something is actually selected
         If IsNothing(iGridLyrics.CurRow) Then Exit Sub
 
         ' What should be copied?
@@ -437,7 +415,7 @@ Partial Public Class frmMain
 
     End Sub
 
-    ' Build a basic word-timestamp list from a line's text so a merged/split line's words can be timed later.
+    ' Build a basic word-timestamp list from a line's text so a merged line's words can be timed later.
     Private Shared Function UntimedWords(text As String) As List(Of WordTimestamp)
         ' Only single spaces split words, and empty pieces are dropped. Each word gets time 0,
         ' which marks it as untimed.
@@ -575,8 +553,6 @@ Partial Public Class frmMain
     ' ------------------------------------------------------------------------------
     ' Offset! All the lyrics (or the LRC) are based on a certain offset.
     ' ------------------------------------------------------------------------------
-
-    ' The offset currently applied to the shown line times, in milliseconds
 
     Private Sub mnuSyncSetOffset_Click(sender As System.Object, e As System.EventArgs) Handles mnuSyncSetOffset.Click
         DoShowOffsetDialog()

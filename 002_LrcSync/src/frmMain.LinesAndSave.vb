@@ -76,7 +76,7 @@ Partial Public Class frmMain
             If oSorted(i).Item2 IsNot Nothing Then
                 oNewWordTimestamps(i) = oSorted(i).Item2
             End If
-            ' Enforce minimum 3-second duration for rows that would otherwise be 0 length
+            ' A row with no real end (end <= start, or UnknownEndMs) is given 3 seconds
             If oItem.EndTimeMs - oItem.StartTimeMs <= 0 OrElse oItem.EndTimeMs = UnknownEndMs Then
                 oItem.EndTimeMs = oItem.StartTimeMs + 3 * 1000
             End If

@@ -5,12 +5,6 @@ Imports TenTec.Windows.iGridLib
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    ' Word-level timestamps extracted from enhanced LRC files
-
-    ' Extra lines found in the LRC header
-
-    ' False for plain LRC, True for enhanced LRC with word timestamps
-
     Private WithEvents iGridWords As iGrid
 
     Public Sub ApplyFonts()

@@ -207,7 +207,7 @@ Partial Public Class frmMain
         btMediaNext.Enabled = True
 
 
-        'TEST FOR AUDIO-ONLY FILE
+        ' A file without audio cannot be played
         If Not myPlayer.Has.Audio Then
             myPlayer.Stop()
             _positionSlider.Refresh()
@@ -780,7 +780,7 @@ Partial Public Class frmMain
             frm.NewValue = sText
             If frm.ShowDialog(Me) = DialogResult.OK Then
 
-                ' 1. Sync to SubtitleListitem
+                ' Sync to SubtitleListitem
                 Dim _NewText As String = frm.NewValue
                 iGridLyrics.CurRow.Cells("text").Value = _NewText
                 Dim _Index As Integer = -1

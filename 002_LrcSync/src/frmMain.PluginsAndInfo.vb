@@ -9,12 +9,10 @@ Imports TenTec.Windows.iGridLib
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    'Required by the Windows Form Designer
-
     Private WithEvents mnuRawPaste As System.Windows.Forms.ToolStripMenuItem
     Private WithEvents mnuRawPastePlain As System.Windows.Forms.ToolStripMenuItem
 
-#Region "Tag Table Handling"
+#Region "Enhanced Preview States"
 
     ''' <summary>
     ''' Builds the timed highlight states for one line. The first state, at 0 ms, is the plain text.
@@ -159,7 +157,8 @@ Partial Public Class frmMain
         End Try
     End Sub
 
-    ' Called when a search-source menu item is clicked. Delegates entirely to the plugin.
+    ' Called when a search-source menu item is clicked. Hands the track tags to the plugin, shows
+    ' its search dialog and loads the result.
     Private Sub OnSearchPluginClick(sender As Object, e As EventArgs)
         ' The sender's Tag must hold the plugin, as LoadSearchPlugins sets it. Any other sender
         ' makes this cast throw.
@@ -379,7 +378,7 @@ Partial Public Class frmMain
             bDirtyFile = True
             Me.Text = MyCaption()
 
-            ' move colorgrid playhead to first row
+            ' reset line tracking and clear the row selection
             If iGridLyrics.Rows.Count > 0 Then ResetLyricsSync()
 
             SyncWaveformLyrics()

@@ -5,8 +5,6 @@ Option Infer On
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    ' Enhanced format properties
-
 
     ' Runs write with all line and word times shifted by the display offset,
     ' then puts the original times back.
@@ -421,8 +419,7 @@ Partial Public Class frmMain
 
     ' The timestamp isn't in a valid mm:ss format: put the old value back and warn
     Private Sub RefuseTimeInput(r As TenTec.Windows.iGridLib.iGRow, colIndex As Integer, oldMs As Long)
-        ' Old times past Integer.MaxValue are clamped because FormatLrcTime takes an Integer; zero
-        ' puts back a blank cell.
+        ' Old times past Integer.MaxValue are clamped to it; zero puts back a blank cell.
         r.Cells(colIndex).Value = If(oldMs > 0, FormatLrcTime(CInt(Math.Min(oldMs, Integer.MaxValue))), "")
         AddHistory("Time not changed: type it as mm:ss.xx (for example 01:23.45)")
         System.Media.SystemSounds.Beep.Play()

@@ -8,8 +8,12 @@ Partial Public Class frmMain
     ''' Public fields can be set from outside the form, so the dirty flag and the ready and playing
     ''' flags are not changed only by this class.
     ''' </summary>
-    Public bDirtyFile As Boolean
+    Public bDirtyFile As Boolean ' Variable to indicate there are unsaved changes
+    ' The file that was double-clicked in explorer, or selected
+    ' for a folder, or created from scratch.  Full path.
     Public sSelectedTarget As String
+    ' The file (basic filename) that contains the subtitle info.  Full path.
+    ' Probably identical to sSelectedTarget if that was the subtitle; different if a media file.
     Public sSelectedFile As String
     Public sDisplayLanguage As String
     Public bMediaLocked As Boolean
@@ -26,12 +30,13 @@ Partial Public Class frmMain
     Private _positionSlider As PositionSlider
 
     Public iMediaDuration As Long
+    ' The current time set by the media window, in milliseconds
     Public iMediaCurrentMs As Long
 
-    ' --- BUGFIX 72: Manual transition flag to prevent race conditions ---
+    ' Manual transition flag to prevent race conditions
     Private bManualTransition As Boolean
     Private bPauseTrigger As Boolean
-    ' --- BugFix 42: One-time force resume flag for navigation events ---
+    ' One-time force resume flag for navigation events
     Private bForceResume As Boolean
     Private iPauseMark As Long
     ''' <summary>
@@ -39,22 +44,23 @@ Partial Public Class frmMain
     ''' reached or passed.
     ''' </summary>
     Private Const NoPauseMark As Long = Long.MaxValue  ' No target, therefore no need for bPauseTrigger
-    ' inside frmMain (instance fields area)
+    ' The subtitle from sSelectedFile; consists of a series of SubtitleListitem
     Private _LyricsCatalog As SubtitleCatalog
 
     Public bPlayerReady As Boolean
-    'bugfix #27 formally add preview text and play window to bugfix
     Private myMetadata As ABX.VideoPlayer.Metadata
     Public bWindowHistory As Boolean
-    'Bugfix #61: Save last enhanced preview state for re-render
+    ' Last enhanced preview state, saved for re-render
     Private _LastEnhancedPreview As String
     ''' <summary>
     ''' A list of pairs rather than a dictionary, so the same Integer key may appear more than once
     ''' and entries keep the order they were added in. It is Nothing until a list is assigned.
     ''' </summary>
     Private _EnhancedPreviewStates As List(Of KeyValuePair(Of Integer, String))
+    ' The index of the line currently previewed in a Structured LRC, or -1 if no line is shown
     Private _EnhancedPreviewLineIndex As Integer
     Public bWindowSync As Boolean
+    ' The timeline of lyrics.
     Public myTimeline As lrcTimeline
 
     ''' <summary>
@@ -76,18 +82,17 @@ Partial Public Class frmMain
     ''' </summary>
     Private dMediaPlaybackSpeed As Decimal
 
-    ''' <summary>
-    ''' Whenever entries are added or removed here, _IsEnhancedMode has to be updated too, since it
-    ''' mirrors Count &gt; 0. An empty dictionary therefore means not enhanced.
-    ''' </summary>
+    ' Word-level timestamps (Enhanced LRC) keyed by lyric line index (zero-based).
     Private _WordTimestamps As Dictionary(Of Integer, List(Of WordTimestamp))
+    ' Metadata lines that come before the first timestamp (e.g. Enhanced LRC headers [re:] / [ve:])
     Private _ExtraHeaderLines As List(Of String)
     ''' <summary>
     ''' Unlike NoPauseMark this is an Integer and a reachable value. 999999 ms is 16 min 39.999 s,
     ''' so positions in longer media go past it.
     ''' </summary>
-    Private Const UnknownEndMs As Integer = 999999 ' Bugfix #117 unknown ending time tolerance
-    Private _IsEnhancedMode As Boolean ' Bugfix 113: mirror of WordTimestamps.Count > 0
+    Private Const UnknownEndMs As Integer = 999999 ' unknown ending time
+    ' True when the currently open file is a Structured LRC.
+    Private _IsEnhancedMode As Boolean
     Friend WithEvents cmWords As ContextMenuStrip
     Friend WithEvents mnuWordAdd As ToolStripMenuItem
     Friend WithEvents mnuWordDelete As ToolStripMenuItem
@@ -107,7 +112,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private _adjustSelected As List(Of TenTec.Windows.iGridLib.iGRow)
     Private _adjustFromRow As TenTec.Windows.iGridLib.iGRow
-    ' --- Bugfix #30: quality of life. Adjust existing line timing relative to set position
+    ' The offset currently applied to the shown line times, in milliseconds
     Private _ShownOffsetMs As Long
     Private _EnhancedPreviewKey As String
 

@@ -375,9 +375,8 @@ Module modCommon
             Double.TryParse(parts(0), System.Globalization.NumberStyles.Any, System.Globalization.CultureInfo.InvariantCulture, seconds)
         End If
 
-        ' "01:12.34" gives 60,000 + 72,340 = 132,340? No: 1 minute is 60,000 and 12.34 s is
-        ' 12,340, giving 72,340 ms. Negative totals return 0, and large totals are clamped to
-        ' Integer.MaxValue.
+        ' "01:12.34" gives 60,000 + 12,340 = 72,340 ms. Negative totals return 0, and large totals
+        ' are clamped to Integer.MaxValue.
         Dim total As Double = minutes * 60000.0 + seconds * 1000.0
         If Double.IsNaN(total) OrElse total < 0 Then Return 0
         Return CInt(Math.Min(Math.Round(total), Integer.MaxValue))

@@ -1,5 +1,3 @@
-Imports System.Drawing.Text
-
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 

@@ -1,4 +1,3 @@
-Imports System.Windows.Forms
 Imports TenTec.Windows.iGridLib
 
 ''' <summary>

@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class frmOnlineGenerate
     Inherits System.Windows.Forms.Form

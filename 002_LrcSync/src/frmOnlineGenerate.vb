@@ -1,6 +1,3 @@
-Imports System.Windows.Forms
-Imports System.Diagnostics
-
 Public Class frmOnlineGenerate
 
     Private Sub lnkQuickLrc_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkQuickLrc.LinkClicked

@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class frmOnlineSubtitle
     Inherits System.Windows.Forms.Form

@@ -1,6 +1,3 @@
-Imports System.Windows.Forms
-Imports System.Diagnostics
-
 Public Class frmOnlineSubtitle
 
     Private Sub lnkNikse_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles lnkNikse.LinkClicked

@@ -1,5 +1,3 @@
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' Plain-text editor for the whole lyrics file. The caller sets RawText, shows the dialog, then
 ''' reads RawText back.

@@ -1,5 +1,4 @@
 Imports System.Text
-Imports LrcSync
 
 ''' <summary>
 ''' Interactive search dialog for lrclib.net.
@@ -123,7 +122,7 @@ Partial Public Class frmSearch
     ''' and is not compounded on reopen.
     ''' </summary>
     Private Sub frmSearch_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ' Show a value-positive empty preview so the right pane looks intentional.
+        ' Start with an empty preview (header "Preview", blank text boxes).
         DoBlankPreview()
 
         ' Apply any context that was set before the dialog opened (first-open case).
@@ -162,10 +161,10 @@ Partial Public Class frmSearch
     ''' Called from Load and Resize.
     ''' </summary>
     Private Sub PositionWebLink()
-        Dim sf As Single = GetDpiScaleFactor(Me)
-        ' With btnApply.Left = 965, a link 124 wide and sf = 1, the link's Left is 965 - 124 - 20
+        Dim scale As Single = GetDpiScaleFactor(Me)
+        ' With btnApply.Left = 965, a link 124 wide and scale = 1, the link's Left is 965 - 124 - 20
         ' = 821.
-        lnkWebInterface.Left = btnApply.Left - lnkWebInterface.Width - CInt(20 * sf)
+        lnkWebInterface.Left = btnApply.Left - lnkWebInterface.Width - CInt(20 * scale)
     End Sub
 
     Private Sub frmSearch_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
@@ -186,7 +185,7 @@ Partial Public Class frmSearch
     End Function
 
     Private Sub btnSearch_Click(sender As Object, e As EventArgs) Handles btnSearch.Click
-        ' fire and forget; async setups complete on the UI thread via continuation
+        ' fire and forget; the async search finishes on the UI thread via continuation
         DoSearch()
     End Sub
 
@@ -219,15 +218,15 @@ Partial Public Class frmSearch
         Dim gen As Integer = _SearchGen
         ' The trimmed texts are copied on the UI thread, because the pool thread running Search
         ' must not read the controls.
-        Dim qt As String = txtTitle.Text.Trim()
-        Dim qa As String = txtArtist.Text.Trim()
-        Dim ql As String = txtAlbum.Text.Trim()
+        Dim queryTitle As String = txtTitle.Text.Trim()
+        Dim queryArtist As String = txtArtist.Text.Trim()
+        Dim queryAlbum As String = txtAlbum.Text.Trim()
 
         Try
             ' Offload the blocking HTTP call to a pool thread; await-ing the Task returns
             ' control to the UI thread via the message-pump continuation.
             Dim searchResult As List(Of LrcLibSearchResult) = Await Task.Run(
-                Function() LrcLibClient.Search(qt, qa, ql))
+                Function() LrcLibClient.Search(queryTitle, queryArtist, queryAlbum))
 
             ' A superseded or closed search exits here before anything is stored or shown.
             If Not IsCurrent(gen) Then Exit Sub

@@ -329,14 +329,15 @@ Public Class WaveformGenerator
                                                        End Sub
                     proc.BeginErrorReadLine()
 
-                    ' Poll every 200 ms; give up once ffmpeg has run
+                    ' Poll every POLL_MS; give up once ffmpeg has run
                     ' for FFMPEG_TIMEOUT_MS without progress (temp wav not growing)
+                    Const POLL_MS As Integer = 200
                     Dim msSinceProgress As Integer = 0
                     Dim lastWavLength As Long = -1
                     ' The timeout counts time without output growth, so a long file that keeps
                     ' writing never times out.
-                    Do While Not proc.WaitForExit(200)
-                        msSinceProgress += 200
+                    Do While Not proc.WaitForExit(POLL_MS)
+                        msSinceProgress += POLL_MS
                         Try
                             ' The file may not exist yet in the first polls, and then the read
                             ' error is ignored.
